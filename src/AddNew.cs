@@ -159,6 +159,8 @@ namespace OBDAREN
                             int result = s.add_student(full_name, col_id, col_name, dep_id, dep_name, std_study_type, phoneNumber, examNumber, branch_name, channel_id, channel_name, branch_id, user_id, gender, activation_code, id_card);
                             if (result > 0)
                             {
+                                seccuess_label.BackColor = System.Drawing.Color.LightGreen;
+                                seccuess_label.Text = "تم الاضافة بنجاح";
                                 seccuess_label.Visible = true;
                                 text_fullname.Text = "";
                                 text_phone.Text = "";
@@ -222,6 +224,8 @@ namespace OBDAREN
                                     int result = s.add_student(full_name, col_id, col_name, dep_id, dep_name, std_study_type, phoneNumber, examNumber, branch_name, channel_id, channel_name, branch_id, user_id, gender, activation_code, id_card);
                                     if (result > 0)
                                     {
+                                        seccuess_label.BackColor = System.Drawing.Color.LightGreen;
+                                        seccuess_label.Text = "تم الاضافة بنجاح";
                                         seccuess_label.Visible = true;
                                         text_fullname.Text = "";
                                         text_phone.Text = "";

@@ -122,9 +122,9 @@ namespace OBDAREN
 
 
             OBDAREN.Modeller.seats_modeller seat = new OBDAREN.Modeller.seats_modeller();
-            // Only a result above 1 counts as success. A result of 0 or 1 shows the failure
+            // The new id (1 or more) counts as success. A result of 0 or -1 shows the failure
             // dialog.
-            if (seat.add_seats(seat_dep, seat_study_type, seat_branch, seats_no, seat_channel) > 1)
+            if (seat.add_seats(seat_dep, seat_study_type, seat_branch, seats_no, seat_channel) > 0)
             {
                 Toast.Success("تمت اضافة المقاعد بنجاح");
             }

@@ -289,6 +289,7 @@ namespace OBDAREN
                 else if (((students_modeller)all_students[i]).activation == "1")
                     Theme.ToneRow(dataGridView1.Rows[i], RowTone.Info);
             }
+            UpdateRowCountDisplay();
             splashScreenManager1.CloseWaitForm();
 
         }

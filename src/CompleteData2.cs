@@ -116,6 +116,7 @@ namespace OBDAREN
 
         public CompleteData2(string user_id)
         {
+            this.user_id = user_id;
             InitializeComponent();
 
             Theme.Apply(this);
@@ -332,6 +333,7 @@ namespace OBDAREN
             Modeller.FullChecking FC = new Modeller.FullChecking();
             ActiveGate = FC.getActiveGate();
 
+            comboBox_acceptance_gate.Items.Clear();
             comboBox_acceptance_gate.DisplayMember = "Text";
             comboBox_acceptance_gate.ValueMember = "Value";
 
@@ -473,6 +475,7 @@ namespace OBDAREN
             city_array.Clear();
 
             comboBox_city.Items.Clear();
+            college_combo.Items.Clear();
             combo_branch.Items.Clear();
             combo_channel_name.Items.Clear();
             combo_study_type.Items.Clear();

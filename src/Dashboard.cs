@@ -39,8 +39,7 @@ namespace OBDAREN
 
         /// <summary>
         /// Makes dashboard stat panels visible according to the current user's role ("0" = admin,
-        /// "1" = data entry, "2" = activation, "4" = verification); the total records tile is also
-        /// shown for user id "3".
+        /// "1" = data entry, "2" = activation, "3" = finance, "4" = verification).
         /// </summary>
         private void ShowTilesForRole()
         {
@@ -58,9 +57,7 @@ namespace OBDAREN
             panelActivated.Visible    = isAdmin || Session.IsInRole("2");     // activation
             panelVerified.Visible     = isAdmin || Session.IsInRole("4");     // verification
 
-            // Compared as a string, so only the exact text "3" matches; "03" or " 3" would not,
-            // even though both parse to 3.
-            panelTotalRecords.Visible = isAdmin || user_id == "3"; // admin / user id 3
+            panelTotalRecords.Visible = isAdmin || Session.IsInRole("3"); // admin / finance
         }
 
         /// <summary>

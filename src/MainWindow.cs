@@ -35,14 +35,14 @@ namespace OBDAREN
             });
 
             string id = Session.UserId, permission = Session.Permission;
-            // [issue 4] AddScreen("الرئيسية", () => new Dashboard(id));
-            // [issue 5] AddScreen("اضافة طالب", () => new AddNew(id, permission), "1");
-            // [issue 6] AddScreen("الطلبة", () => new All_Students(id, permission), "1", "2", "4", "5");
-            // [issue 7] AddScreen("المنسحبين", () => new withdrawstudents(id), "1", "5");
-            // [issue 8] AddScreen("اكمال البيانات", () => new CompleteData2(id), "4");
-            // [issue 9] AddScreen("المقاعد", () => new Seats());
-            // [issue 10] AddScreen("الاعدادات", () => new Setting());
-            // [issue 10] AddDialog("اضافة مستخدم", () => new AddNewUser());
+            AddScreen("الرئيسية", () => new Dashboard(id));
+            AddScreen("اضافة طالب", () => new AddNew(id, permission), "1");
+            AddScreen("الطلبة", () => new All_Students(id, permission), "1", "2", "4", "5");
+            AddScreen("المنسحبين", () => new withdrawstudents(id), "1", "5");
+            AddScreen("اكمال البيانات", () => new CompleteData2(id), "4");
+            AddScreen("المقاعد", () => new Seats());
+            AddScreen("الاعدادات", () => new Setting());
+            AddDialog("اضافة مستخدم", () => new AddNewUser());
             Shown += (s, e) => { Button first = menu.Controls.OfType<Button>().FirstOrDefault(); if (first != null) first.PerformClick(); };
         }
 

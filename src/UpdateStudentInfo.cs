@@ -368,8 +368,8 @@ namespace OBDAREN
                 combo_dep.Items.Add(new { Text = ((Modeller.dep_modeller)dep_array[i]).dep_name, Value = ((Modeller.dep_modeller)dep_array[i]).id });
                 if (pre_stu_dep.Equals((((Modeller.dep_modeller)dep_array[i]).dep_name)))
                 {
-                    // Selecting the department fires combo_dep_SelectedIndexChanged, which clears
-                    // and refills the study types before the two items below are added.
+                    // Selecting the department fires combo_dep_SelectedIndexChanged, which fills
+                    // the study types; they are cleared before the two items below are added.
                     combo_dep.SelectedIndex = i;
 
                 }
@@ -382,6 +382,7 @@ namespace OBDAREN
             // Study type values are 1 (morning) and 2 (evening). These ids go to
             // get_flag_by_dep_id and update_student, while the text is used in the
             // activated-student comparison.
+            combo_study_type.Items.Clear();
             combo_study_type.Items.Add(new { Text = "صباحي", Value = 1 });
             combo_study_type.Items.Add(new { Text = "مسائي", Value = 2 });
 

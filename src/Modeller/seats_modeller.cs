@@ -182,7 +182,7 @@ namespace OBDAREN.Modeller
         }
 
         /// <summary>
-        /// Returns the new identity on insert. Returns 1 when the same department, study type,
+        /// Returns the new identity on insert. Returns -1 when the same department, study type,
         /// branch and channel combination already exists (after the message is shown). Returns 0
         /// when no connection opens or the insert fails.
         /// </summary>
@@ -210,7 +210,7 @@ namespace OBDAREN.Modeller
                             seats_modeller m = new seats_modeller();
                             m.s_id = r["id"].ToString();
                             seats_array.Add(m);
-                            v = 1;
+                            v = -1;
                         }
                     }
 
