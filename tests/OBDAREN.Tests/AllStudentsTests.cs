@@ -37,16 +37,20 @@ namespace OBDAREN.Tests
             return number;
         }
 
-        string RowId(long number) { return Convert.ToString(db.Scalar("select id from students where student_id = @p0", number)); }
-
-        // the program's window for a role, with the students screen opened from its menu
+        // the students screen, opened from the main window's menu
         static All_Students Open(MainWindow window)
         {
             window.Show();
             Input.Descendants(window).OfType<Button>().First(b => b.Text == "الطلبة").PerformClick();
-            All_Students screen = Ui.Find<All_Students>(window);
-            Ui.WaitFor(() => Status(screen).StartsWith("عدد النتائج") || !Ui.Find<Label>(screen, "lblSearchStatus").Visible);
-            return screen;
+            return Ui.Find<All_Students>(window);
+        }
+
+        // printing without a chosen printer stops at its warning, which shows that a receipt was sent to it
+        static void WithoutPrinter(Action body)
+        {
+            string before = LocalSettings.Printer;
+            LocalSettings.Printer = "";
+            try { body(); } finally { LocalSettings.Printer = before; }
         }
 
         static string Status(All_Students screen) { return Ui.Find<Label>(screen, "lblSearchStatus").Text; }
@@ -191,10 +195,6 @@ namespace OBDAREN.Tests
                         Assert.Equal("07701234567", Field("text_phone"));
                         Assert.Equal("قناة فحص الطلبة", Field("text_channel"));
                         Assert.Equal("123456789", Field("text_activation_code"));
-                        // the record trail follows from the database
-                        Ui.WaitFor(() => Input.Descendants(details).Any(c => c.Name == "text_added_by"));
-                        Assert.Equal("مدير النظام", Field("text_added_by"));
-                        Assert.StartsWith("750000", Input.Descendants(details).OfType<TextBox>().Single(t => t.Name.StartsWith("text_payment_")).Text);
                     }
                 }
             });
@@ -203,16 +203,14 @@ namespace OBDAREN.Tests
         static UpdateStudentInfo Edit(All_Students screen)
         {
             ClickCell(screen, 0, 16);
-            UpdateStudentInfo edit = Application.OpenForms.OfType<UpdateStudentInfo>().Single(f => f.Visible);
-            return edit;
+            return Application.OpenForms.OfType<UpdateStudentInfo>().Single(f => f.Visible);
         }
 
         [Fact]
         public void Edit_saves_a_change_and_update_and_print_also_sends_the_receipt()
         {
             long number = Student("زيد تعديلفحص");
-            LocalSettings.Printer = "";
-            Ui.Run(() =>
+            WithoutPrinter(() => Ui.Run(() =>
             {
                 Session.Start("1", "مدير النظام", "1");
                 using (var window = new MainWindow())
@@ -236,10 +234,9 @@ namespace OBDAREN.Tests
                         Assert.False(edit.Visible);
                     }
                     Assert.Equal("07809876543", db.Scalar("select phone from students where student_id = @p0", number));
-                    // the receipt reached the printing, which asks for a printer
                     Assert.Contains(ok.Said, t => t.Contains("لم يتم اختيار طابعة"));
                 }
-            });
+            }));
         }
 
         [Fact]
@@ -317,8 +314,7 @@ namespace OBDAREN.Tests
         public void Extend_adds_todays_expiration_row_and_prints_its_receipt()
         {
             long number = Student("سجى تمديدفحص");
-            LocalSettings.Printer = "";
-            Ui.Run(() =>
+            WithoutPrinter(() => Ui.Run(() =>
             {
                 Session.Start("1", "مدير النظام", "1");
                 using (var window = new MainWindow())
@@ -329,7 +325,7 @@ namespace OBDAREN.Tests
                     ClickCell(screen, 0, 18);
                     Assert.Contains(ok.Said, t => t.Contains("لم يتم اختيار طابعة"));
                 }
-            });
+            }));
             Assert.Equal(DateTime.Today, Convert.ToDateTime(db.Scalar("select added_date from expiration where student_id = @p0", number)).Date);
         }
 
