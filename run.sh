@@ -59,6 +59,7 @@ PY
     mono src/bin/Debug/net48/OBDAREN.exe ;;
   msn)
     dotnet build src/MSn/App.vbproj -nologo -v q
-    mono src/MSn/bin/Debug/net48/MSn.exe ;;
+    mkdir -p data/msn && cd data/msn    # the captures land in the working folder
+    mono ../../src/MSn/bin/Debug/net48/MSn.exe ;;
   *) echo "usage: bash run.sh test|start|msn"; exit 2 ;;
 esac

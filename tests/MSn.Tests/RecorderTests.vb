@@ -9,6 +9,7 @@ Public Class RecorderTests
         Dim t As New Threading.Thread(
             Sub()
                 Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "msn-" & Guid.NewGuid().ToString("N"))
+                Dim home As String = Environment.CurrentDirectory
                 IO.Directory.CreateDirectory(dir)
                 Environment.CurrentDirectory = dir
                 Try
@@ -20,6 +21,10 @@ Public Class RecorderTests
                 Finally
                     videoscreenwindow.Dispose()
                     Form1.Dispose()
+                    Environment.CurrentDirectory = home
+                    ' rm, because with MONO_IOMAP set Mono's Directory.Delete turns the \ in these
+                    ' names into / and then cannot find them.
+                    Process.Start("rm", "-rf " & dir).WaitForExit()
                 End Try
             End Sub)
         t.SetApartmentState(Threading.ApartmentState.STA)
@@ -28,7 +33,9 @@ Public Class RecorderTests
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    ' Lets the forms' timers and messages run until done() holds or the time is up.
+    ' Lets the forms' timers and messages run until done() holds or the time is up. A capture
+    ' takes about 120 ms here and Mono's DoEvents goes on while a timer is due, so the tests
+    ' that record pick the 2 frames a second rate first, or DoEvents might never come back.
     Private Shared Function Pump(ByVal done As Func(Of Boolean), ByVal ms As Integer) As Boolean
         Dim until As Date = Date.Now.AddMilliseconds(ms)
         Do
@@ -47,6 +54,7 @@ Public Class RecorderTests
     Public Sub RecAndStopSaveNumberedCaptures()
         OnUiThread(
             Sub()
+                Form1.INT500.PerformClick()
                 Form1.REC.PerformClick()
                 Assert.True(Pump(Function() CInt(Form1.FileNUM.Text) >= 3, 10000))
                 Form1.STP.PerformClick()
@@ -79,6 +87,7 @@ Public Class RecorderTests
                 Form1.Button9.PerformClick()
                 Dim video As videoscreenwindow = videoscreenwindow
                 Assert.True(video.Visible)
+                Form1.INT500.PerformClick()
                 Form1.REC.PerformClick()
                 Assert.True(Pump(Function() CInt(Form1.FileNUM.Text) >= 3, 10000))
                 Form1.STP.PerformClick()
