@@ -134,6 +134,7 @@ namespace OBDAREN.Tests
             Session.Start("1", "مدير النظام", "0");
             string folder = Path.Combine(Path.GetTempPath(), "w7-export-" + Guid.NewGuid().ToString("N"));
             Directory.CreateDirectory(folder);
+            string path = Path.Combine(folder, "withdrawn.xlsx");
             Ui.Run(() =>
             {
                 using (MainWindow main = new MainWindow())
@@ -145,8 +146,11 @@ namespace OBDAREN.Tests
                     Timer save = new Timer { Interval = 50 };
                     save.Tick += (s, e) =>
                     {
-                        foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToList())
-                            Console.WriteLine("MODAL " + f.GetType() + " " + string.Join(", ", Input.Descendants(f).Select(c => c.GetType().Name + ":" + c.Name + ":" + c.Text))); foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Modal && f.Visible).ToList()) f.Close();
+                        foreach (Form dialog in Application.OpenForms.Cast<Form>().Where(f => f.Visible && f.GetType().Name == "DialogForm").ToList())
+                        {
+                            Input.Descendants(dialog).OfType<ComboBox>().Single(c => c.Text.EndsWith(".xlsx") && !c.Text.StartsWith("Excel")).Text = path;
+                            Input.Descendants(dialog).OfType<Button>().Single(b => b.Text == "Save").PerformClick();
+                        }
                     };
                     save.Start();
                     LinkLabel link = Input.Descendants(screen).OfType<LinkLabel>().Single(l => l.Text == "تصدير Excel");
@@ -155,6 +159,13 @@ namespace OBDAREN.Tests
                     save.Dispose();
                 }
             });
+            using (FileStream file = File.OpenRead(path))
+            {
+                var sheet = new NPOI.XSSF.UserModel.XSSFWorkbook(file).GetSheetAt(0);
+                Assert.Equal("اسم الطالب", sheet.GetRow(0).GetCell(2).StringCellValue);
+                Assert.Equal(1, sheet.LastRowNum);
+                Assert.Equal("منسحب سبعة دال", sheet.GetRow(1).GetCell(2).StringCellValue);
+            }
         }
     }
 }
