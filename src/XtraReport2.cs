@@ -54,7 +54,8 @@ namespace OBDAREN
 
             // re_date sits in the PageFooter band, not Detail, so it prints with the footer.
             re_date.Text = date;
-            re_channel_name.Text = channal_name;
+            // The amount shares the channel's two-line box.
+            re_channel_name.Text = channal_name + Environment.NewLine + req_amount;
 
         }
 
