@@ -54,8 +54,8 @@ namespace OBDAREN
 
             // re_date sits in the PageFooter band, not Detail, so it prints with the footer.
             re_date.Text = date;
-            // The amount shares the channel's two-line box.
-            re_channel_name.Text = channal_name + Environment.NewLine + req_amount;
+            // The amount follows the channel on its line.
+            re_channel_name.Text = channal_name + "  " + req_amount;
 
         }
 
