@@ -7,7 +7,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD
 export MONO_IOMAP=all
-export FONTCONFIG_FILE="$ROOT/stubs/fonts/fonts.conf"   # the forms' Cairo font -> Noto Sans Arabic
+export FONTCONFIG_FILE="$ROOT/stubs/fonts/fonts.conf"   # the forms' Cairo font -> Noto Kufi Arabic
 DB_PORT=14330
 
 build() {
