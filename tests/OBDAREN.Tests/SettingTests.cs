@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.Drawing.Printing;
 using System.IO;
 using System.Linq;
@@ -162,6 +163,17 @@ namespace OBDAREN.Tests
                     string path = answer.Said[0].Split('\n').Last().Split('|')[0].Trim();
                     // the stand-in's server keeps SQL Server's '\' after the folder it reports
                     Assert.True(File.Exists(path.Replace('\\', '/')), path);
+                    // the backup opens as the same database
+                    Process copy = Db.StartServer(path.Replace('\\', '/'), false, out string copied);
+                    try
+                    {
+                        using (var con = new System.Data.SqlClient.SqlConnection(copied))
+                        {
+                            con.Open();
+                            Assert.Equal(db.Scalar("select count(*) from students"), new System.Data.SqlClient.SqlCommand("select count(*) from students", con).ExecuteScalar());
+                        }
+                    }
+                    finally { copy.Kill(); }
                     Assert.Contains(Maintenance.LastBackup, Ui.Find<PageHeader>(setting).Subtitle);
                     Assert.StartsWith(DateTime.Now.ToString("yyyy-MM-dd"), Maintenance.LastBackup);
                 }

@@ -30,19 +30,30 @@ namespace OBDAREN.Tests
             string folder = Path.Combine(Path.GetTempPath(), "obdaren-tests-" + Guid.NewGuid().ToString("N"));
             Directory.CreateDirectory(folder);
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", folder);
+            server = StartServer(Path.Combine(folder, "test.db"), true, out ConnectionString);
+            ConnectionSetup.Save(ConnectionString);
+        }
+
+        // A stand-in on a free port for the database file (made anew from the schema when asked);
+        // it is stopped when the tests end, however they end.
+        public static Process StartServer(string file, bool fromSchema, out string connectionString)
+        {
             var probe = new TcpListener(IPAddress.Loopback, 0);
             probe.Start();
             int port = ((IPEndPoint)probe.LocalEndpoint).Port;
             probe.Stop();
-            server = Process.Start(new ProcessStartInfo("dotnet",
+            var server = Process.Start(new ProcessStartInfo("dotnet",
                 "\"" + Path.Combine(Root, "stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll") + "\" --port " + port +
-                " --db \"" + Path.Combine(folder, "test.db") + "\" --user tests --password tests-pw --init \"" +
-                Path.Combine(Root, "src/db/schema.sql") + "\"")
-            { UseShellExecute = false, RedirectStandardOutput = true });
+                " --db \"" + file + "\" --user tests --password tests-pw" +
+                (fromSchema ? " --init \"" + Path.Combine(Root, "src/db/schema.sql") + "\"" : ""))
+            { UseShellExecute = false, RedirectStandardOutput = true, RedirectStandardError = true });
+            server.ErrorDataReceived += (s, e) => { };
+            server.BeginErrorReadLine();
+            AppDomain.CurrentDomain.DomainUnload += (s, e) => { try { server.Kill(); } catch (Exception) { } };
             var ready = server.StandardOutput.ReadLineAsync();
             if (!ready.Wait(60000) || ready.Result != "ready") throw new InvalidOperationException("the SQL Server stand-in did not start");
-            ConnectionString = "Data Source=127.0.0.1," + port + ";Initial Catalog=OBDAREN;User ID=tests;Password=tests-pw";
-            ConnectionSetup.Save(ConnectionString);
+            connectionString = "Data Source=127.0.0.1," + port + ";Initial Catalog=OBDAREN;User ID=tests;Password=tests-pw";
+            return server;
         }
 
         static string FindRoot()
