@@ -5,7 +5,7 @@ using Xunit;
 
 namespace OBDAREN.Tests
 {
-    // What Main does after the connection: the update offer, then the sign-in.
+    // What Main does: the connection, the update offer, then the sign-in.
     [Collection("app")]
     public class StartTests
     {
@@ -25,6 +25,27 @@ namespace OBDAREN.Tests
                 status = string.Join(" ", Input.Descendants(dialog).OfType<Label>().Select(l => l.Text));
                 return dialog.DialogResult;
             }
+        }
+
+        [Fact]
+        public void The_connection_dialog_opens_only_when_the_saved_connection_fails()
+        {
+            Ui.Run(() =>
+            {
+                using (var answer = Ui.Answer("خروج"))
+                {
+                    try
+                    {
+                        Assert.True(ConnectionSetup.EnsureConnected());
+                        Assert.Empty(answer.Said);
+
+                        ConnectionSetup.Save("Data Source=127.0.0.1,1;Initial Catalog=OBDAREN;User ID=tests;Password=tests-pw;Connect Timeout=2");
+                        Assert.False(ConnectionSetup.EnsureConnected());
+                        Assert.Contains("تعذر الاتصال بقاعدة البيانات", Assert.Single(answer.Said));
+                    }
+                    finally { ConnectionSetup.Save(db.ConnectionString); }
+                }
+            });
         }
 
         [Fact]
