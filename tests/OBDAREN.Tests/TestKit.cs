@@ -63,25 +63,18 @@ namespace OBDAREN.Tests
             return dir;
         }
 
-        public object Scalar(string sql, params object[] values)
-        {
-            using (var con = new SqlConnection(ConnectionString))
-            {
-                con.Open();
-                var cmd = new SqlCommand(sql, con);
-                for (int i = 0; i < values.Length; i++) cmd.Parameters.AddWithValue("@p" + i, values[i] ?? DBNull.Value);
-                return cmd.ExecuteScalar();
-            }
-        }
+        public object Scalar(string sql, params object[] values) { return Run(sql, values, cmd => cmd.ExecuteScalar()); }
 
-        public int Exec(string sql, params object[] values)
+        public int Exec(string sql, params object[] values) { return (int)Run(sql, values, cmd => cmd.ExecuteNonQuery()); }
+
+        object Run(string sql, object[] values, Func<SqlCommand, object> execute)
         {
             using (var con = new SqlConnection(ConnectionString))
             {
                 con.Open();
                 var cmd = new SqlCommand(sql, con);
                 for (int i = 0; i < values.Length; i++) cmd.Parameters.AddWithValue("@p" + i, values[i] ?? DBNull.Value);
-                return cmd.ExecuteNonQuery();
+                return execute(cmd);
             }
         }
 
