@@ -11,6 +11,7 @@ namespace OBDAREN
         readonly Panel menu = new Panel { Dock = DockStyle.Right, Width = 220, BackColor = Color.FromArgb(30, 41, 59) };
         readonly Panel content = new Panel { Dock = DockStyle.Fill };
         Control current;
+        Action first;
         int nextTop = 90;
 
         public MainWindow()
@@ -43,7 +44,8 @@ namespace OBDAREN
             AddScreen("المقاعد", () => new Seats());
             AddScreen("الاعدادات", () => new Setting());
             AddDialog("اضافة مستخدم", () => new AddNewUser());
-            Shown += (s, e) => { Button first = menu.Controls.OfType<Button>().FirstOrDefault(); if (first != null) first.PerformClick(); };
+            // الشاشة الاولى تفتح مع النافذة
+            Load += (s, e) => { if (first != null) first(); };
         }
 
         // المدير يرى كل الشاشات، وبدون صلاحيات تعني المدير فقط
@@ -78,6 +80,7 @@ namespace OBDAREN
             entry.FlatAppearance.BorderSize = 0;
             entry.Click += (s, e) => open();
             menu.Controls.Add(entry);
+            if (first == null) first = open;
             nextTop += 48;
         }
 
