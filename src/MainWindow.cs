@@ -36,7 +36,7 @@ namespace OBDAREN
             });
 
             string id = Session.UserId, permission = Session.Permission;
-            AddScreen("الرئيسية", () => new Dashboard(id), "1", "2", "3", "4", "5");
+            AddScreen("الرئيسية", () => new Dashboard(id), "1", "2", "3", "4");
             AddScreen("اضافة طالب", () => new AddNew(id, permission), "1");
             AddScreen("الطلبة", () => new All_Students(id, permission), "1", "2", "4", "5");
             AddScreen("المنسحبين", () => new withdrawstudents(id), "1", "5");

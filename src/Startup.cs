@@ -172,6 +172,7 @@ namespace OBDAREN
             System.Data.SqlClient.SqlConnectionStringBuilder b = new System.Data.SqlClient.SqlConnectionStringBuilder();
             try { b.ConnectionString = connectionString ?? ""; } catch (Exception) { }
             string source = b.DataSource ?? "";
+            if (source.StartsWith("tcp:", StringComparison.OrdinalIgnoreCase)) source = source.Substring(4);
             int comma = source.LastIndexOf(",", StringComparison.Ordinal);
             server.Text = comma > 0 ? source.Substring(0, comma) : source;
             port.Text = comma > 0 ? source.Substring(comma + 1).Trim() : "";
@@ -196,12 +197,11 @@ namespace OBDAREN
             }
             System.Data.SqlClient.SqlConnectionStringBuilder b = new System.Data.SqlClient.SqlConnectionStringBuilder
             {
-                DataSource = port.Text.Trim() == "" ? server.Text.Trim() : server.Text.Trim() + "," + port.Text.Trim(),
+                DataSource = port.Text.Trim() == "" ? server.Text.Trim() : "tcp:" + server.Text.Trim() + "," + port.Text.Trim(),
                 InitialCatalog = database.Text.Trim(),
                 // المنفذ صريح، فالاكتشاف عبر UDP يؤخّر الفشل بلا فائدة لو احتُجب البث على الشبكة
                 ConnectTimeout = 5
             };
-            if (port.Text.Trim() != "") b.NetworkLibrary = "DBMSSOCN";
             if (windowsLogin.Checked) b.IntegratedSecurity = true;
             else { b.UserID = user.Text.Trim(); b.Password = password.Text; }
             return b.ConnectionString;

@@ -27,25 +27,51 @@ namespace OBDAREN.Tests
             }
         }
 
+        // The dialog as the user meets it when the saved connection fails: its port field names the
+        // port that failed; a test with it fails, a test with the stand-in's port succeeds, and save keeps it.
         [Fact]
-        public void The_connection_dialog_opens_only_when_the_saved_connection_fails()
+        public void The_connection_dialog_opens_only_when_the_saved_connection_fails_and_saves_the_port_typed()
         {
+            string port = new System.Data.SqlClient.SqlConnectionStringBuilder(db.ConnectionString).DataSource.Split(',')[1];
+            var said = new System.Collections.Generic.List<string>();
             Ui.Run(() =>
             {
-                using (var answer = Ui.Answer("خروج"))
+                int opened = 0;
+                using (AdminScreens.OnDialog<ConnectionDialog>(d =>
+                {
+                    opened++;
+                    TextBox portBox = Input.Descendants(d).OfType<TextBox>().ToArray()[1];
+                    Button test = Input.Descendants(d).OfType<Button>().Single(b => b.Text == "اختبار الاتصال");
+                    foreach (string typed in new[] { portBox.Text, port })
+                    {
+                        portBox.Text = typed;
+                        test.PerformClick();
+                        try { Ui.WaitFor(() => test.Enabled); } catch (TimeoutException) { }
+                        said.Add(typed + ": " + string.Join(" ", Input.Descendants(d).OfType<Label>().Select(l => l.Text)));
+                    }
+                    Input.Descendants(d).OfType<Button>().Single(b => b.Text == "حفظ ومتابعة").PerformClick();
+                    try { Ui.WaitFor(() => !d.Visible); } catch (TimeoutException) { d.Close(); }
+                }))
                 {
                     try
                     {
                         Assert.True(ConnectionSetup.EnsureConnected());
-                        Assert.Empty(answer.Said);
+                        Assert.Equal(0, opened);
 
                         ConnectionSetup.Save("Data Source=127.0.0.1,1;Initial Catalog=OBDAREN;User ID=tests;Password=tests-pw;Connect Timeout=2");
-                        Assert.False(ConnectionSetup.EnsureConnected());
-                        Assert.Contains("تعذر الاتصال بقاعدة البيانات", Assert.Single(answer.Said));
+                        Assert.True(ConnectionSetup.EnsureConnected());
+                        Assert.Equal(1, opened);
+                        Assert.Contains("tcp:127.0.0.1," + port, ConnectionSetup.Saved);
+                        Assert.Null(ConnectionSetup.Test(ConnectionSetup.Saved));
                     }
                     finally { ConnectionSetup.Save(db.ConnectionString); }
                 }
             });
+            Assert.Equal(2, said.Count);
+            Assert.StartsWith("1: ", said[0]);
+            Assert.Contains("تعذر الاتصال بقاعدة البيانات", said[0]);
+            Assert.Contains("فشل الاتصال", said[0]);
+            Assert.Contains("تم الاتصال بنجاح", said[1]);
         }
 
         [Fact]
