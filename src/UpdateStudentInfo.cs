@@ -369,7 +369,7 @@ namespace OBDAREN
                 if (pre_stu_dep.Equals((((Modeller.dep_modeller)dep_array[i]).dep_name)))
                 {
                     // Selecting the department fires combo_dep_SelectedIndexChanged, which fills
-                    // the study types; they are cleared before the two items below are added.
+                    // the study types that the department offers.
                     combo_dep.SelectedIndex = i;
 
                 }
@@ -381,19 +381,14 @@ namespace OBDAREN
 
             // Study type values are 1 (morning) and 2 (evening). These ids go to
             // get_flag_by_dep_id and update_student, while the text is used in the
-            // activated-student comparison.
-            combo_study_type.Items.Clear();
-            combo_study_type.Items.Add(new { Text = "صباحي", Value = 1 });
-            combo_study_type.Items.Add(new { Text = "مسائي", Value = 2 });
-
-            if (stu_stype.Equals("صباحي"))
+            // activated-student comparison. The student's type is selected among those
+            // the department offers; one it does not offer leaves the choice empty.
+            for (int i = 0; i < combo_study_type.Items.Count; i++)
             {
-                combo_study_type.SelectedIndex = 0;
-            }
-
-            else if (stu_stype.Equals("مسائي"))
-            {
-                combo_study_type.SelectedIndex = 1;
+                if (stu_stype.Equals(((dynamic)combo_study_type.Items[i]).Text))
+                {
+                    combo_study_type.SelectedIndex = i;
+                }
             }
 
             if (gender.Equals("ذكر"))

@@ -240,22 +240,26 @@ namespace OBDAREN.Tests
         }
 
         [Fact]
-        public void Edit_opens_an_evening_student_of_a_morning_only_department_as_evening()
+        public void Edit_offers_the_study_types_of_the_students_department_with_the_stored_one_selected()
         {
             db.Exec("if not exists (select 1 from department where id = 13) insert into department (id, name, college_id, amount, last_inserted_id) values (13, N'قسم صباحي فحص', 96, 1000, 1)");
-            long number = Student("مها صباحيفحص", studyType: 2, department: 13);
+            long morningOnly = Student("مها صباحيفحص", department: 13);
+            long evening = Student("سعد مسائيفحص", studyType: 2);
             Ui.Run(() =>
             {
                 Session.Start("1", "مدير النظام", "1");
                 using (var window = new MainWindow())
                 {
                     All_Students screen = Open(window);
-                    Search(screen, number.ToString());
-                    using (UpdateStudentInfo edit = Edit(screen))
+                    foreach (var expected in new[] { Tuple.Create(morningOnly, "صباحي", 1), Tuple.Create(evening, "مسائي", 2) })
                     {
-                        ComboBox studyType = Ui.Find<ComboBox>(edit, "combo_study_type");
-                        Assert.Equal("مسائي", studyType.Text);
-                        Assert.Equal(2, studyType.Items.Count);
+                        Search(screen, expected.Item1.ToString());
+                        using (UpdateStudentInfo edit = Edit(screen))
+                        {
+                            ComboBox studyType = Ui.Find<ComboBox>(edit, "combo_study_type");
+                            Assert.Equal(expected.Item2, studyType.Text);
+                            Assert.Equal(expected.Item3, studyType.Items.Count);
+                        }
                     }
                 }
             });
