@@ -39,6 +39,10 @@ namespace SqlServerStandIn
             c.CreateFunction("datediff", (string u, object a, object b) => a is DBNull || b is DBNull ? null : (object)DateDiff(u, Date(a), Date(b)));
             c.CreateFunction("tsql_right", (string s, long n) => s == null ? null : s.Substring(Math.Max(0, s.Length - (int)n)));
             c.CreateFunction("tsql_left", (string s, long n) => s == null ? null : s.Substring(0, Math.Min(s.Length, (int)n)));
+            // a CHECK of every integer column: SQLite's affinity has already made a number of what converts
+            c.CreateFunction("tsql_int", (object v, string type) => v is string || (v is double d && d != Math.Floor(d))
+                ? throw new SqlError(245, "Conversion failed when converting the nvarchar value '" + Convert.ToString(v, Inv) + "' to data type " + type + ".")
+                : true, isDeterministic: true);
             c.CreateFunction("serverproperty", (string p) => p.ToLowerInvariant() switch
             {
                 "instancedefaultbackuppath" => BackupDir,
@@ -303,6 +307,7 @@ namespace SqlServerStandIn
             }
             if (x == 787) return new SqlError(547, "The statement conflicted with a FOREIGN KEY constraint.");
             if (x == 275) return new SqlError(547, "The statement conflicted with a CHECK constraint.");
+            if (m.StartsWith("Conversion failed")) return new SqlError(245, m + ".");
             if (m.StartsWith("no such table: ")) return new SqlError(208, "Invalid object name '" + m.Substring(15) + "'.");
             if (m.StartsWith("no such column: ")) return new SqlError(207, "Invalid column name '" + m.Substring(16) + "'.");
             if (e.SqliteErrorCode == 5 || e.SqliteErrorCode == 6) return new SqlError(1222, "Lock request time out period exceeded.");

@@ -336,7 +336,8 @@ namespace SqlServerStandIn
         }
 
         // CREATE TABLE: identity columns become SQLite rowid aliases, text columns get the
-        // server's case-insensitive, trailing-space-blind comparison, (max) becomes (-1).
+        // server's case-insensitive, trailing-space-blind comparison, integer columns refuse what
+        // doesn't convert, (max) becomes (-1).
         string CreateTable()
         {
             int open = TSql.Top(t, x => x.Is("("));
@@ -369,6 +370,8 @@ namespace SqlServerStandIn
                     }
                     string restSql = new Translator(rest, val).Sub(0, rest.Count);
                     if (ident) { type = "integer"; restSql = pk ? Regex.Replace(restSql, @"PRIMARY\s+KEY", "PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase) : restSql + " PRIMARY KEY AUTOINCREMENT"; }
+                    // integer columns hold SQL Server's rule: text that is no whole number is refused (tsql_int)
+                    else if (type == "int" || type == "bigint" || type == "smallint" || type == "tinyint" || type == "bit") restSql += " CHECK (tsql_int(" + name + ", '" + type + "'))";
                     if (type.Contains("char") || type.Contains("text") || type == "sysname") type += " COLLATE tsql";
                     parts.Add(name + " " + type + " " + restSql);
                 }

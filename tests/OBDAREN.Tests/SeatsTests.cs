@@ -111,10 +111,18 @@ namespace OBDAREN.Tests
                     ClickCell(grid, 7, Row(grid, Dep));
                     using (update_seats_no form = Opened<update_seats_no>())
                     {
+                        // the database refuses a count that is no number, as SQL Server does, and the row stays
+                        using (var told = Ui.Answer("موافق"))
+                        {
+                            Ui.Find<TextBox>(form, "text_seats_no").Text = "abc";
+                            Input.Click(Ui.Find<Control>(form, "bunifuFlatButton1"));
+                            Assert.Contains(told.Said, t => t.Contains("Conversion failed when converting the nvarchar value 'abc' to data type int."));
+                        }
+                        Assert.Equal(25, Quota("seats_no", 7901, 1));
                         Ui.Find<TextBox>(form, "text_seats_no").Text = "30";
                         Input.Click(Ui.Find<Control>(form, "bunifuFlatButton1"));
                     }
-                    Assert.Equal(30, Convert.ToInt32(Quota("seats_no", 7901, 1)));
+                    Assert.Equal(30, Quota("seats_no", 7901, 1));
 
                     ClickCell(grid, 6, Row(grid, Dep));
                     using (UpdateSeats form = Opened<UpdateSeats>())
