@@ -54,7 +54,7 @@ namespace OBDAREN
             dataObj.school_gra_year = CommitGradYear();
             dataObj.school_average = textBox_average.Text ?? "";
             dataObj.no_failing_years = textBox_fail_no.Text ?? "";
-            dataObj.acceptance_year = "17";
+            dataObj.acceptance_year = textBox_acceptance_year.Text ?? "";
             dataObj.form_number = textBox_form_number.Text ?? "";
             dataObj.notes = richTextBox_notes.Text ?? "";
             dataObj.checker_id = user_id;

@@ -323,13 +323,13 @@ namespace OBDAREN
                 MessageDialog.Show("رقم الطالب غير صحيح يرجى ادخال الرقم الصحيح");
                 return;
             }
-            // PrepareDataToUpdate runs before validation and before any Yes/No prompt, so the
-            // record is already submitted by the time the user answers. Its code only picks the
+            // Validation and the Yes/No prompt come first: PrepareDataToUpdate submits the record
+            // only when the form is valid or the user answers Yes. Its code only picks the
             // message below: 1 means saved locally only, 2 means saved locally and on the portal,
             // and 3 means the portal refused and portalReason holds its reply. Any other value
             // gets the generic error.
-            int update_result = PrepareDataToUpdate();
             int val_status = validation();
+            int update_result = val_status == 0 ? PrepareDataToUpdate() : 0;
             if (val_status == 0)
             {
                 //
@@ -352,12 +352,13 @@ namespace OBDAREN
                 return;
             }
             // The prompts only cover status 1 and 2. Status 3, with both kinds of field missing,
-            // reaches the end of the method without a message.
+            // reaches the end of the method without a message or a submission.
             if (val_status == 1)
             {
                 var result = MessageDialog.Show("هناك معلومات اساسية مفقودة, هل تريد الاستمرار؟", "!!! انتباه", MessageBoxButtons.YesNo);
                 if (result == DialogResult.Yes)
                 {
+                    update_result = PrepareDataToUpdate();
                     if (update_result == 1)  //  Update Locally Only
                     {
                         MessageDialog.Show("تم تحديث معلومات الطالب في سيرفر التسجيل فقط");
@@ -391,6 +392,7 @@ namespace OBDAREN
                 var result = MessageDialog.Show("هناك معلومات غير اساسية مفقودة, هل تريد الاستمرار؟", "!!! انتباه", MessageBoxButtons.YesNo);
                 if (result == DialogResult.Yes)
                 {
+                    update_result = PrepareDataToUpdate();
                     if (update_result == 1)  //  Update Locally Only
                     {
                         MessageDialog.Show("تم تحديث معلومات الطالب في سيرفر التسجيل فقط");

@@ -17,7 +17,7 @@ namespace OBDAREN
             NumericUpDown first = new NumericUpDown
             {
                 Location = new Point(20, 126), Size = new Size(160, 34),
-                Font = Theme.Font(10.5f), Minimum = 0, Maximum = int.MaxValue, Value = 1,
+                Font = Theme.Font(10.5f), Minimum = 0, Maximum = int.MaxValue, Value = 10001,
                 TextAlign = HorizontalAlignment.Center, RightToLeft = RightToLeft.No
             };
             Controls.Add(first);

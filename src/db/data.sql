@@ -1,5 +1,7 @@
 -- OBDAREN sample data for a local start (run after schema.sql).
 -- Departments 13 and 14 are morning-only: AddNew and UpdateStudentInfo offer them study type 1 only.
+-- Each department's counter starts where a season's five-digit counter starts, so student numbers
+-- (prefix + department + counter) have the 8 digits that CompleteData2 takes.
 
 INSERT INTO dbo.colleges (id, name, ordercol) VALUES
     (1, N'كلية الهندسة', 1),
@@ -7,12 +9,12 @@ INSERT INTO dbo.colleges (id, name, ordercol) VALUES
     (3, N'كلية الادارة والاقتصاد', 3);
 
 INSERT INTO dbo.department (id, name, college_id, amount, last_inserted_id) VALUES
-    (11, N'هندسة الحاسوب', 1, 1500000, 1),
-    (12, N'الهندسة المدنية', 1, 1500000, 1),
-    (13, N'طب الاسنان', 2, 5000000, 1),
-    (14, N'الصيدلة', 2, 4000000, 1),
-    (15, N'المحاسبة', 3, 1000000, 1),
-    (16, N'ادارة الاعمال', 3, 1000000, 1);
+    (11, N'هندسة الحاسوب', 1, 1500000, 10001),
+    (12, N'الهندسة المدنية', 1, 1500000, 10001),
+    (13, N'طب الاسنان', 2, 5000000, 10001),
+    (14, N'الصيدلة', 2, 4000000, 10001),
+    (15, N'المحاسبة', 3, 1000000, 10001),
+    (16, N'ادارة الاعمال', 3, 1000000, 10001);
 
 INSERT INTO dbo.branches (id, branch) VALUES
     (1, N'الفرع الرئيسي'),

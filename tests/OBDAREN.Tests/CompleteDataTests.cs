@@ -117,6 +117,15 @@ namespace OBDAREN.Tests
             return Input.Descendants(screen).OfType<StatusChip>().Single(c => c.Visible && c.Text.StartsWith(text));
         }
 
+        // The portal's un-match call (GET, which takes the record off the portal): OK when it held the student.
+        HttpStatusCode Unmatch(string number)
+        {
+            var request = WebRequest.Create(portal.Url + "/" + number);
+            request.Headers["X-Api-Key"] = AppConfig.PortalApiKey;
+            try { using (var response = (HttpWebResponse)request.GetResponse()) return response.StatusCode; }
+            catch (WebException refused) { return ((HttpWebResponse)refused.Response).StatusCode; }
+        }
+
         // Types the reason into the un-match note when it opens and closes it.
         static Timer AnswerNote(string reason)
         {
@@ -169,10 +178,40 @@ namespace OBDAREN.Tests
             Assert.Equal(0L, Convert.ToInt64(db.Scalar("select [checked] from students where student_id = 81000001")));
             Assert.Equal("الاسم لا يطابق الوثيقة", db.Scalar("select un_check_reason from students where student_id = 81000001"));
             Assert.Equal(checker, Convert.ToString(db.Scalar("select checker_id from students where student_id = 81000001")));
-            var request = WebRequest.Create(portal.Url + "/81000001");
-            request.Headers["X-Api-Key"] = AppConfig.PortalApiKey;
-            var gone = Assert.Throws<WebException>(() => request.GetResponse());
-            Assert.Equal(HttpStatusCode.NotFound, ((HttpWebResponse)gone.Response).StatusCode);
+            Assert.Equal(HttpStatusCode.NotFound, Unmatch("81000001"));
+        }
+
+        // The question about a missing basic field comes before the upload: "لا" sends and saves nothing,
+        // "نعم" uploads and saves the record with the acceptance year shown on the form.
+        [Fact]
+        public void A_missing_gate_is_asked_about_before_the_upload()
+        {
+            AddStudent("81000006", "810006");
+            string year = null;
+            Ui.Run(() =>
+            {
+                using var main = new MainWindow();
+                CompleteData2 screen = OpenScreen(main);
+                Search(screen, "81000006");
+                Ui.Find<ComboBox>(screen, "comboBox_acceptance_gate").SelectedIndex = -1;
+                year = Ui.Find<TextBox>(screen, "textBox_acceptance_year").Text;
+                using (var no = Ui.Answer("لا"))
+                {
+                    Press(screen, "bunifuFlatButton1");
+                    Assert.Contains("معلومات اساسية مفقودة", no.Said.Single());
+                }
+                Assert.Equal(0L, Convert.ToInt64(db.Scalar("select [checked] from students where student_id = 81000006")));
+                Assert.Equal(HttpStatusCode.NotFound, Unmatch("81000006"));
+                using (var yes = Ui.Answer("نعم"))
+                {
+                    Press(screen, "bunifuFlatButton1");
+                    Assert.Single(yes.Said);
+                }
+            });
+            Assert.Equal(AppConfig.AdmissionYear.ToString(), year);
+            Assert.Equal(1L, Convert.ToInt64(db.Scalar("select [checked] from students where student_id = 81000006")));
+            Assert.Equal(year, db.Scalar("select acceptance_year from students where student_id = 81000006"));
+            Assert.Equal(HttpStatusCode.OK, Unmatch("81000006"));
         }
 
         [Fact]
