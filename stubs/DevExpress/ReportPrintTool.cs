@@ -2,7 +2,9 @@
 // calls. A plain renderer: Print lays the report's bands top to bottom on one page (the margin bands in the
 // margins, the page footer at the foot of a fixed page) and prints it through System.Drawing.Printing to the
 // named printer under the document's name, with no dialog: each label's text in its box with its borders,
-// each barcode's text, each picture, all scaled by the document's ScaleFactor.
+// each barcode's text, each picture, all scaled by the document's ScaleFactor. A label that CanGrow grows to
+// the height its text needs, and what lies below it in its band moves down by as much, as does the band's
+// bottom.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -52,8 +54,18 @@ namespace DevExpress.XtraReports.UI
                 float unit = report.ReportUnit == ReportUnit.TenthsOfAMillimeter ? 254f : 100f;
                 float left = ToPoints(report.Margins.Left, unit), top = ToPoints(report.Margins.Top, unit);
                 float bottom = ToPoints(report.Margins.Bottom, unit);
+                bool rtl = report.RightToLeft == RightToLeft.Yes;
                 List<Band> bands = report.Bands.OrderBy(Rank).ToList();
-                float content = bands.Where(b => !IsMargin(b)).Sum(b => ToPoints(b.HeightF, b.Dpi)) * scale;
+                // Text is measured before printing, as the page's length depends on it; a bitmap's graphics
+                // measures it as the printer's lays it out, or a little longer.
+                Dictionary<Band, BandLayout> layouts;
+                using (Bitmap bitmap = new Bitmap(1, 1))
+                using (Graphics measure = Graphics.FromImage(bitmap))
+                {
+                    measure.PageUnit = GraphicsUnit.Point;
+                    layouts = bands.ToDictionary(b => b, b => Layout(measure, b, rtl));
+                }
+                float content = bands.Where(b => !IsMargin(b)).Sum(b => layouts[b].Height) * scale;
                 float width = ToPoints(report.PageWidth, unit);
                 float height = report.RollPaper ? top + content + bottom : ToPoints(report.PageHeight, unit);
 
@@ -70,18 +82,18 @@ namespace DevExpress.XtraReports.UI
                     KeepJobName(printerName, print.DocumentName);
                     Graphics g = e.Graphics;
                     g.PageUnit = GraphicsUnit.Point;
-                    bool rtl = report.RightToLeft == RightToLeft.Yes;
                     float y = top;
                     foreach (Band band in bands)
                     {
-                        float bandHeight = ToPoints(band.HeightF, band.Dpi) * scale;
-                        if (band is TopMarginBand) DrawBand(g, band, left, 0, scale, rtl);
-                        else if (band is BottomMarginBand) DrawBand(g, band, left, height - bottom, scale, rtl);
+                        BandLayout layout = layouts[band];
+                        float bandHeight = layout.Height * scale;
+                        if (band is TopMarginBand) DrawBand(g, band, layout, left, 0, scale, rtl);
+                        else if (band is BottomMarginBand) DrawBand(g, band, layout, left, height - bottom, scale, rtl);
                         else if (band is PageFooterBand && !report.RollPaper)
-                            DrawBand(g, band, left, Math.Max(y, height - bottom - bandHeight), scale, rtl);
+                            DrawBand(g, band, layout, left, Math.Max(y, height - bottom - bandHeight), scale, rtl);
                         else
                         {
-                            DrawBand(g, band, left, y, scale, rtl);
+                            DrawBand(g, band, layout, left, y, scale, rtl);
                             y += bandHeight;
                         }
                     }
@@ -115,51 +127,113 @@ namespace DevExpress.XtraReports.UI
             return 2;
         }
 
-        private static void DrawBand(Graphics g, Band band, float x, float y, float scale, bool rtl)
+        /// <summary>A band as it prints, in points before scaling: its controls' boxes and its height.</summary>
+        private sealed class BandLayout
+        {
+            public readonly Dictionary<XRControl, RectangleF> Boxes = new Dictionary<XRControl, RectangleF>();
+            public float Height;
+        }
+
+        /// <summary>
+        /// Lays a band's controls out top to bottom: a label that CanGrow grows to the height its text needs, a
+        /// control moves down as far as the bottom of any control above it moved, and the band's bottom moves
+        /// as far as any control's bottom moved.
+        /// </summary>
+        private static BandLayout Layout(Graphics g, Band band, bool rtl)
+        {
+            BandLayout layout = new BandLayout();
+            float grown = 0;
+            foreach (XRControl control in band.Controls.OrderBy(c => c.LocationFloat.Y))
+            {
+                RectangleF designed = Box(control, PointF.Empty), box = designed;
+                foreach (KeyValuePair<XRControl, RectangleF> above in layout.Boxes)
+                {
+                    float bottom = Box(above.Key, PointF.Empty).Bottom;
+                    if (bottom <= designed.Top) box.Y = Math.Max(box.Y, designed.Y + above.Value.Bottom - bottom);
+                }
+                if (control is XRLabel label && label.CanGrow) box.Height = Math.Max(box.Height, TextHeight(g, control, box, rtl));
+                layout.Boxes[control] = box;
+                grown = Math.Max(grown, box.Bottom - designed.Bottom);
+            }
+            layout.Height = ToPoints(band.HeightF, band.Dpi) + grown;
+            return layout;
+        }
+
+        /// <summary>The control's designed box in points, from the origin of what holds it.</summary>
+        private static RectangleF Box(XRControl control, PointF origin)
+        {
+            return new RectangleF(origin.X + ToPoints(control.LocationFloat.X, control.Dpi),
+                origin.Y + ToPoints(control.LocationFloat.Y, control.Dpi),
+                ToPoints(control.WidthF, control.Dpi), ToPoints(control.HeightF, control.Dpi));
+        }
+
+        private static void DrawBand(Graphics g, Band band, BandLayout layout, float x, float y, float scale, bool rtl)
         {
             GraphicsState state = g.Save();
             g.TranslateTransform(x, y);
             g.ScaleTransform(scale, scale);
-            foreach (XRControl control in band.Controls) DrawControl(g, control, PointF.Empty, rtl);
+            foreach (XRControl control in band.Controls) DrawControl(g, control, layout.Boxes[control], rtl);
             g.Restore(state);
         }
 
-        private static void DrawControl(Graphics g, XRControl control, PointF origin, bool rtl)
+        private static void DrawControl(Graphics g, XRControl control, RectangleF box, bool rtl)
         {
-            RectangleF box = new RectangleF(origin.X + ToPoints(control.LocationFloat.X, control.Dpi),
-                origin.Y + ToPoints(control.LocationFloat.Y, control.Dpi),
-                ToPoints(control.WidthF, control.Dpi), ToPoints(control.HeightF, control.Dpi));
-            // Border widths are in pixels (96 per inch).
-            float border = control.Borders == BorderSide.None ? 0 : control.BorderWidth * Points / 96f;
-
+            float border = Border(control);
             if (control is XRPictureBox picture) DrawPicture(g, picture, box);
-            else if (control is XRLabel || control is XRBarCode) DrawText(g, control, box, border, rtl);
+            else if (control is XRLabel || control is XRBarCode) DrawText(g, control, box, rtl);
             if (border > 0) DrawBorders(g, control.Borders, box, border);
 
-            foreach (XRControl child in control.Controls) DrawControl(g, child, box.Location, rtl);
+            foreach (XRControl child in control.Controls) DrawControl(g, child, Box(child, box.Location), rtl);
         }
 
-        private static void DrawText(Graphics g, XRControl control, RectangleF box, float border, bool rtl)
+        /// <summary>Border widths are in pixels (96 per inch).</summary>
+        private static float Border(XRControl control)
         {
-            if (string.IsNullOrEmpty(control.Text)) return;
+            return control.Borders == BorderSide.None ? 0 : control.BorderWidth * Points / 96f;
+        }
+
+        /// <summary>The box less the borders and the padding: where the text is laid out.</summary>
+        private static RectangleF TextArea(XRControl control, RectangleF box)
+        {
+            float border = Border(control);
             PaddingInfo padding = control.Padding;
             float dpi = padding.Dpi > 0 ? padding.Dpi : control.Dpi;
-            RectangleF area = RectangleF.FromLTRB(box.Left + border + ToPoints(padding.Left, dpi),
+            return RectangleF.FromLTRB(box.Left + border + ToPoints(padding.Left, dpi),
                 box.Top + border + ToPoints(padding.Top, dpi), box.Right - border - ToPoints(padding.Right, dpi),
                 box.Bottom - border - ToPoints(padding.Bottom, dpi));
-            if (area.Width <= 0 || area.Height <= 0) return;
+        }
 
-            using (StringFormat format = new StringFormat())
-            {
-                TextAlignment alignment = control.TextAlignment;
-                // Near is the right side in right-to-left text, so a left alignment mirrors, as it does there.
-                format.Alignment = alignment == TextAlignment.TopCenter || alignment == TextAlignment.MiddleCenter
-                    || alignment == TextAlignment.BottomCenter ? StringAlignment.Center : StringAlignment.Near;
-                format.LineAlignment = alignment == TextAlignment.TopLeft || alignment == TextAlignment.TopCenter
-                    ? StringAlignment.Near : alignment == TextAlignment.BottomCenter ? StringAlignment.Far : StringAlignment.Center;
-                if (rtl) format.FormatFlags |= StringFormatFlags.DirectionRightToLeft;
+        private static StringFormat TextFormat(XRControl control, bool rtl)
+        {
+            StringFormat format = new StringFormat();
+            TextAlignment alignment = control.TextAlignment;
+            // Near is the right side in right-to-left text, so a left alignment mirrors, as it does there.
+            format.Alignment = alignment == TextAlignment.TopCenter || alignment == TextAlignment.MiddleCenter
+                || alignment == TextAlignment.BottomCenter ? StringAlignment.Center : StringAlignment.Near;
+            format.LineAlignment = alignment == TextAlignment.TopLeft || alignment == TextAlignment.TopCenter
+                ? StringAlignment.Near : alignment == TextAlignment.BottomCenter ? StringAlignment.Far : StringAlignment.Center;
+            if (rtl) format.FormatFlags |= StringFormatFlags.DirectionRightToLeft;
+            return format;
+        }
+
+        /// <summary>The height of a box of this width whose text area holds all of the control's text.</summary>
+        private static float TextHeight(Graphics g, XRControl control, RectangleF box, bool rtl)
+        {
+            RectangleF area = TextArea(control, box);
+            if (string.IsNullOrEmpty(control.Text) || area.Width <= 0) return 0;
+            using (StringFormat format = TextFormat(control, rtl))
+                // A layout height of 0 leaves the height open.
+                return g.MeasureString(control.Text, control.Font ?? SystemFonts.DefaultFont, new SizeF(area.Width, 0), format).Height
+                    + box.Height - area.Height;
+        }
+
+        private static void DrawText(Graphics g, XRControl control, RectangleF box, bool rtl)
+        {
+            if (string.IsNullOrEmpty(control.Text)) return;
+            RectangleF area = TextArea(control, box);
+            if (area.Width <= 0 || area.Height <= 0) return;
+            using (StringFormat format = TextFormat(control, rtl))
                 g.DrawString(control.Text, control.Font ?? SystemFonts.DefaultFont, Brushes.Black, area, format);
-            }
         }
 
         /// <summary>Each border lies inside the box.</summary>

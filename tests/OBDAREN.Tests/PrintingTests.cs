@@ -12,7 +12,7 @@ namespace OBDAREN.Tests
 {
     // The receipt as AddNew prints it after a save (current_student of the new row, then print_rec),
     // on the CUPS queue "PDF" that run.sh sets up (cups-pdf writes the PDFs to ~/PDF).
-    // College 71, department 711 and student numbers 2711900x belong to these tests.
+    // College 71, departments 711 and 712 and student numbers 2711900x belong to these tests.
     [Collection("app")]
     public class PrintingTests
     {
@@ -24,13 +24,15 @@ namespace OBDAREN.Tests
             this.db = db;
             db.Exec("if not exists (select 1 from colleges where id = 71) begin " +
                     "insert into colleges (id, name, ordercol) values (71, N'كلية الطباعة', 71); " +
-                    "insert into department (id, name, college_id, amount, last_inserted_id) values (711, N'قسم الطباعة', 71, 1750000, 1); end");
+                    "insert into department (id, name, college_id, amount, last_inserted_id) values (711, N'قسم الطباعة', 71, 1750000, 1), " +
+                    "(712, N'قسم طب الاسنان', 71, 5000000, 1); end");
         }
 
-        int Student(long number)
+        int Student(long number, string name = "طالب الوصل", int department = 711, string channel = "قناة الوصل")
         {
             db.Exec("insert into students (student_id, full_name, college_id, college_name, department_id, department_name, study_type, " +
-                    "user_id, acceptance_channel_name) values (@p0, N'طالب الوصل', 71, N'كلية الطباعة', 711, N'قسم الطباعة', 1, 1, N'قناة الوصل')", number);
+                    "user_id, acceptance_channel_name) select @p0, @p1, 71, N'كلية الطباعة', id, name, 1, 1, @p3 from department where id = @p2",
+                    number, name, department, channel);
             return Convert.ToInt32(db.Scalar("select id from students where student_id = @p0", number));
         }
 
@@ -63,10 +65,9 @@ namespace OBDAREN.Tests
                 .Cast<Match>().Select(m => m.Value));
         }
 
-        [Fact]
-        public void A_receipt_ends_printed_in_a_pdf_holding_the_students_number_and_amount()
+        // prints the student's receipt on the queue and gives the text of the PDF it ends in
+        static string PrintedText(int key)
         {
-            int key = Student(27119001);
             string folder = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF");
             DateTime start = DateTime.Now.AddSeconds(-2);
             string said = null;
@@ -81,9 +82,26 @@ namespace OBDAREN.Tests
             FileInfo pdf = null;
             Ui.WaitFor(() => (pdf = new DirectoryInfo(folder).GetFiles("*.pdf").Where(f => f.LastWriteTime >= start)
                 .OrderByDescending(f => f.LastWriteTime).FirstOrDefault()) != null, 60000);
-            string text = Run("pdftotext", "\"" + pdf.FullName + "\" -");
+            return Run("pdftotext", "\"" + pdf.FullName + "\" -");
+        }
+
+        [Fact]
+        public void A_receipt_ends_printed_in_a_pdf_holding_the_students_number_and_amount()
+        {
+            string text = PrintedText(Student(27119001));
             Assert.Contains("27119001", text);
             Assert.Contains("1,750,000", text);
+        }
+
+        // The channel's amount, the name's last word and the footer's last line each need a line more than
+        // their labels were designed with: the labels grow and push what lies below them down. The name is in
+        // Latin letters, as pdftotext does not read these PDFs' Arabic glyphs back reliably.
+        [Fact]
+        public void A_long_channels_amount_a_three_word_name_and_the_footer_print_whole()
+        {
+            string text = PrintedText(Student(27119003, "Abdulrahman Mustafa Alhusseini", 712, "القبول الموازي"));
+            Assert.Contains("5,000,000", text);
+            foreach (string word in new[] { "Abdulrahman", "Mustafa", "Alhusseini", "IRU" }) Assert.Contains(word, text);
         }
 
         [Fact]
