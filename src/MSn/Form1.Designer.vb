@@ -332,6 +332,7 @@ Partial Class Form1
         '
         'RECscreen
         '
+        Me.RECscreen.Interval = 1000
         '
         'Form1
         '

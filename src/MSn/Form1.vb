@@ -103,7 +103,9 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Process.Start("C:\Neqscreen_rec")
+        ' The captures are saved as fileDIR & number & type (RECScreen_Tick), so they sit in the
+        ' folder that holds fileDIR, not in fileDIR itself.
+        Process.Start(New IO.FileInfo(fileDIR.Text).DirectoryName)
     End Sub
 
     Private Sub fileTYPE_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fileTYPE.SelectedIndexChanged
@@ -121,8 +123,9 @@ Public Class Form1
     End Sub
 
     Private Sub NotifyIcon1_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDoubleClick
-        ' This shows the preview window, while this form stays hidden.
-        videoscreenwindow.Show()
+        ' This shows the recorder again and takes its icon out of the tray.
+        Me.Show()
+        Me.NotifyIcon1.Visible = False
     End Sub
 
 End Class

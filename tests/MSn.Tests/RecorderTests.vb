@@ -81,6 +81,15 @@ Public Class RecorderTests
     End Sub
 
     <Fact>
+    Public Sub RateWithoutButtonIsTheOneTheLabelShows()
+        OnUiThread(
+            Sub()
+                Assert.Equal("1 F/S", Form1.Label1.Text)
+                Assert.Equal(1000, Form1.RECscreen.Interval)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub VideoShowsNewestFrameAndFollowsUntilClosed()
         OnUiThread(
             Sub()
@@ -115,7 +124,7 @@ Public Class RecorderTests
     End Function
 
     <Fact>
-    Public Sub HidePutsRecorderInTrayAndItsDoubleClickShowsVideo()
+    Public Sub HidePutsRecorderInTrayAndItsDoubleClickBringsItBack()
         OnUiThread(
             Sub()
                 Form1.Button2.PerformClick()
@@ -123,7 +132,8 @@ Public Class RecorderTests
                 Assert.True(Form1.NotifyIcon1.Visible)
                 GetType(NotifyIcon).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                     .Invoke(Form1.NotifyIcon1, New Object() {New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
-                Assert.True(Pump(Function() videoscreenwindow.Visible, 2000))
+                Assert.True(Pump(Function() Form1.Visible, 2000))
+                Assert.False(Form1.NotifyIcon1.Visible)
             End Sub)
     End Sub
 
