@@ -20,6 +20,18 @@ printer() {
   bash stubs/cups/setup-printer.sh
 }
 
+has_tray() {   # whether a system tray owns this display's _NET_SYSTEM_TRAY_S0 selection
+  python3 - <<'PY'
+import ctypes as c, sys
+x = c.CDLL("libX11.so.6")
+x.XOpenDisplay.restype = c.c_void_p
+x.XInternAtom.argtypes, x.XInternAtom.restype = [c.c_void_p, c.c_char_p, c.c_int], c.c_ulong
+x.XGetSelectionOwner.argtypes, x.XGetSelectionOwner.restype = [c.c_void_p, c.c_ulong], c.c_ulong
+d = x.XOpenDisplay(None)
+sys.exit(0 if d and x.XGetSelectionOwner(d, x.XInternAtom(d, b"_NET_SYSTEM_TRAY_S0", 0)) else 1)
+PY
+}
+
 sql_server() {   # $1 = database file; schema and sample data are loaded when the file is new
   local init=()
   [ -f "$1" ] || init=(--init src/db/schema.sql --init src/db/data.sql)
@@ -60,6 +72,7 @@ PY
   msn)
     dotnet build src/MSn/App.vbproj -nologo -v q
     mkdir -p data/msn && cd data/msn    # the captures land in the working folder
+    has_tray || { trayer & trap "kill $!" EXIT; }   # "හන්ගන්න" puts MSn in the tray; Xvfb has none
     mono ../../src/MSn/bin/Debug/net48/MSn.exe ;;
   *) echo "usage: bash run.sh test|start|msn"; exit 2 ;;
 esac
