@@ -12,6 +12,7 @@ Public Class Form1
 
         If dirInfo.Exists Then
             fileDIR.Text = "C:\belvirel\saved"
+            IO.Directory.CreateDirectory(fileDIR.Text)
         Else
 
             dirInfo.Create()
@@ -32,19 +33,22 @@ Public Class Form1
             ' monitors are left out.
             Dim capturedimage As New Bitmap(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height)
             Dim g As Graphics = Graphics.FromImage(capturedimage)
-            g.CopyFromScreen(New Point(0, 0), New Point(0, 0), New Size(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height))
-            Dim astring As String = fileDIR.Text
-            Dim bstring As String = FileNUM.Text
-            Dim cstring As String = fileTYPE.Text
-            ' VB converts the text to a number, adds 1 and stores the result back as text, so "5"
-            ' becomes "6". Text that isn't a number throws here. The box is disabled, so the user
-            ' can't type into it.
-            FileNUM.Text = FileNUM.Text + 1
-            ' The parts are joined with no separator. For example "C:\belvirel\saved" & "0" &
-            ' ".BMP" gives "C:\belvirel\saved0.BMP", not a file inside that folder.
-            capturedimage.Save(astring & bstring & cstring)
-            g.Dispose()
-            capturedimage.Dispose()
+            Try
+                g.CopyFromScreen(New Point(0, 0), New Point(0, 0), New Size(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height))
+                Dim astring As String = fileDIR.Text
+                Dim bstring As String = FileNUM.Text
+                Dim cstring As String = fileTYPE.Text
+                ' VB converts the text to a number, adds 1 and stores the result back as text, so "5"
+                ' becomes "6". Text that isn't a number throws here. The box is disabled, so the user
+                ' can't type into it.
+                FileNUM.Text = FileNUM.Text + 1
+                ' The file goes inside the folder: "C:\belvirel\saved" with "0.BMP" gives
+                ' "C:\belvirel\saved\0.BMP".
+                capturedimage.Save(IO.Path.Combine(astring, bstring & cstring))
+            Finally
+                g.Dispose()
+                capturedimage.Dispose()
+            End Try
 
         End If
 
@@ -62,7 +66,7 @@ Public Class Form1
 
     Private Sub INT10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles INT10.Click
         Label1.Text = "100 FPS"
-        RECscreen.Interval = "1"
+        RECscreen.Interval = "10"
     End Sub
 
     Private Sub INT50_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles INT50.Click
@@ -103,9 +107,8 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' The captures are saved as fileDIR & number & type (RECScreen_Tick), so they sit in the
-        ' folder that holds fileDIR, not in fileDIR itself.
-        Process.Start(New IO.FileInfo(fileDIR.Text).DirectoryName)
+        ' The captures are saved inside fileDIR (RECScreen_Tick).
+        Process.Start(fileDIR.Text)
     End Sub
 
     Private Sub fileTYPE_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fileTYPE.SelectedIndexChanged

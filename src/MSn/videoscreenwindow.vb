@@ -14,10 +14,10 @@ Public Class videoscreenwindow
         ShowNewest()
     End Sub
 
-    ' The recorder saves frame N as folder & N & type (Form1.RECScreen_Tick) and then moves its
+    ' The recorder saves frame N as N & type in the folder (Form1.RECScreen_Tick) and then moves its
     ' counter on to N + 1, so the newest frame is the one numbered one below the counter.
     Private Sub ShowNewest()
-        Dim path As String = Form1.fileDIR.Text & (Form1.FileNUM.Text - 1) & Form1.fileTYPE.Text
+        Dim path As String = IO.Path.Combine(Form1.fileDIR.Text, (Form1.FileNUM.Text - 1) & Form1.fileTYPE.Text)
         If Not IO.File.Exists(path) Then Return
         Dim written As Date = IO.File.GetLastWriteTime(path)
         If path = shownPath AndAlso written = shownTime Then Return

@@ -47,8 +47,39 @@ Public Class RecorderTests
     End Function
 
     Private Shared Function Saved(ByVal n As Integer) As String
-        Return Form1.fileDIR.Text & n & Form1.fileTYPE.Text
+        Return IO.Path.Combine(Form1.fileDIR.Text, n & Form1.fileTYPE.Text)
     End Function
+
+    ' Records until frame 0 is saved, then stops.
+    Private Shared Sub RecordOneFrame()
+        Form1.INT500.PerformClick()
+        Form1.REC.PerformClick()
+        Assert.True(Pump(Function() CInt(Form1.FileNUM.Text) >= 1, 10000))
+        Form1.STP.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub CapturesAreSavedInsideTheFolder()
+        OnUiThread(
+            Sub()
+                RecordOneFrame()
+                Assert.Equal({"0.BMP"}, IO.Directory.GetFiles(Form1.fileDIR.Text).Select(AddressOf IO.Path.GetFileName))
+            End Sub)
+    End Sub
+
+    ' The second start finds the first one's folder and switches to the saved folder.
+    <Fact>
+    Public Sub SecondStartSavesInsideTheSavedFolder()
+        OnUiThread(
+            Sub()
+                Form1.Dispose()
+                Form1.Show()
+                Assert.Equal("C:\belvirel\saved", Form1.fileDIR.Text)
+                Assert.True(IO.Directory.Exists(Form1.fileDIR.Text))
+                RecordOneFrame()
+                Assert.True(IO.File.Exists(Saved(0)))
+            End Sub)
+    End Sub
 
     <Fact>
     Public Sub RecAndStopSaveNumberedCaptures()
