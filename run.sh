@@ -71,7 +71,7 @@ PY
     mono src/bin/Debug/net48/OBDAREN.exe ;;
   msn)
     dotnet build src/MSn/App.vbproj -nologo -v q
-    mkdir -p data/msn && cd data/msn    # the captures land in the working folder
+    mkdir -p data/msn && cd data/msn    # the capture folder (C:\belvirel\...) lands in the working folder
     has_tray || { trayer & trap "kill $!" EXIT; }   # "හන්ගන්න" puts MSn in the tray; Xvfb has none
     mono ../../src/MSn/bin/Debug/net48/MSn.exe ;;
   *) echo "usage: bash run.sh test|start|msn"; exit 2 ;;
