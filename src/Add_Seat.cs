@@ -110,6 +110,11 @@ namespace OBDAREN
         {
             // Every combo needs a selection before saving, because a null SelectedItem makes the
             // dynamic Value access throw.
+            if (combo_channel.SelectedItem == null || combo_dep.SelectedItem == null || combo_study_type.SelectedItem == null || combo_branch.SelectedItem == null)
+            {
+                MessageDialog.Show("يجب ملئ الحقول كافة");
+                return;
+            }
             string seat_channel = ((dynamic)combo_channel.SelectedItem).Value.ToString();
 
             string seat_dep = ((dynamic)combo_dep.SelectedItem).Value.ToString();

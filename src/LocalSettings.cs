@@ -25,7 +25,8 @@ namespace OBDAREN
             get
             {
                 // The file is read once per process and then cached. Later changes made to the
-                // file by another running instance are not seen.
+                // file by another running instance are not seen. A read that fails is not cached,
+                // so the next call reads the file again.
                 if (values != null) return values;
                 // Keys ignore case, so "printer" and "Printer" are the same entry.
                 values = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
@@ -44,7 +45,7 @@ namespace OBDAREN
                         }
                     }
                 }
-                catch (Exception) { }
+                catch (Exception) { values = null; return new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase); }
                 return values;
             }
         }
@@ -58,8 +59,10 @@ namespace OBDAREN
         public static void Set(string key, string value)
         {
             // Line breaks become spaces because each entry is one line, and a newline would split
-            // the value on the next read. Each Set rewrites the whole file.
+            // the value on the next read. Each Set rewrites the whole file, and writes nothing
+            // while the file cannot be read, so the settings it holds are not lost.
             Values[key] = (value ?? "").Replace("\r", " ").Replace("\n", " ");
+            if (values == null) return;
             try
             {
                 Directory.CreateDirectory(folder);

@@ -349,9 +349,15 @@ namespace OBDAREN
                         string sid = dataGridView1.CurrentRow.Cells[0].Value.ToString();
 
                         seats_modeller s = new seats_modeller();
-                        // The success toast appears only when delete_seats returns exactly 1.
+                        // The success toast appears, and the row leaves the grid, only when
+                        // delete_seats returns exactly 1.
                         if (s.delete_seats(sid) == 1)
+                        {
                             Toast.Success("تم الحذف بنجاح");
+                            dataGridView1.Rows.Remove(dataGridView1.CurrentRow);
+                        }
+                        else
+                            MessageDialog.Show("لا يمكن الحذف");
 
 
                     }

@@ -501,6 +501,12 @@ namespace OBDAREN
         #endregion
         #region Save
 
+        /// <summary>
+        /// Set by a save handler that could not connect or failed to write; the combined save
+        /// reads and clears it.
+        /// </summary>
+        private bool saveFailed;
+
         private void AddSaveAllButton()
         {
             // الازرار الثلاثة طويت وحل مكانها زر واحد في رأس الشاشة.
@@ -533,8 +539,13 @@ namespace OBDAREN
                     bunifuFlatButton3_Click_1(s, e);
                 }
 
-                // Each save handler may already have shown its own toast. This one follows them.
-                Toast.Success("تم حفظ الاعدادات");
+                // Each save handler may already have shown its own toast. This one follows them,
+                // unless a handler could not connect or its write failed.
+                if (!saveFailed)
+                {
+                    Toast.Success("تم حفظ الاعدادات");
+                }
+                saveFailed = false;
             };
         }
         #endregion
@@ -555,8 +566,8 @@ namespace OBDAREN
                 {
                     try
                     {
-                        // If the connection cannot be opened, nothing is written and no message is
-                        // shown.
+                        // If the connection cannot be opened, nothing is written, Connection shows
+                        // its message and the save counts as failed.
                         if (connection.connection())
                         {
                             // Both rows of a pair are written, so exactly one of added_paid and
@@ -575,10 +586,12 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
+                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
+                        saveFailed = true;
                     }
                 }
                 else if (added_activate.Checked)
@@ -602,10 +615,12 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
+                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
+                        saveFailed = true;
                     }
                 }
                 else
@@ -641,10 +656,12 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
+                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
+                        saveFailed = true;
                     }
                 }
                 else if (paid_activated.Checked)
@@ -668,10 +685,12 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
+                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
+                        saveFailed = true;
                     }
                 }
                 else
@@ -757,10 +776,12 @@ namespace OBDAREN
                             Toast.Success("تمت العملية بنجاح");
 
                         }
+                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
+                        saveFailed = true;
                     }
                 }
                 else
@@ -776,10 +797,12 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
+                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
+                        saveFailed = true;
                     }
                 }
             }

@@ -108,6 +108,7 @@ namespace OBDAREN
 			catch (Exception)
 			{
 				MessageDialog.Show("هناك مشكلة في الاتصال مع السيرفر");
+				return;
 			}
 			for (int i = 0; i < this.all_students.Count; i++)
 			{
@@ -158,6 +159,7 @@ namespace OBDAREN
 			catch (Exception)
 			{
 				MessageDialog.Show("هناك مشكلة في الاتصال مع السيرفر");
+				return;
 			}
 			for (int i = 0; i < this.all_students.Count; i++)
 			{

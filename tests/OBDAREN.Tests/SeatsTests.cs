@@ -144,6 +144,63 @@ namespace OBDAREN.Tests
         }
 
         [Fact]
+        public void Saving_a_quota_with_a_list_left_unchosen_asks_for_every_field()
+        {
+            int before = Convert.ToInt32(db.Scalar("select count(*) from seats"));
+            Session.Start("1", "مدير النظام", "0");
+            Ui.Run(() =>
+            {
+                using (var told = Ui.Answer("موافق"))
+                using (Add_Seat form = new Add_Seat())
+                {
+                    form.Show();
+                    Choose(Ui.Find<ComboBox>(form, "combo_channel"), Channel);
+                    Choose(Ui.Find<ComboBox>(form, "combo_dep"), Dep);
+                    Ui.Find<TextBox>(form, "text_seats_no").Text = "12";
+                    Input.Click(Ui.Find<Control>(form, "bunifuFlatButton1"));
+                    Assert.Contains(told.Said, s => s.Contains("يجب ملئ الحقول كافة"));
+                }
+            });
+            Assert.Equal(before, Convert.ToInt32(db.Scalar("select count(*) from seats")));
+        }
+
+        [Fact]
+        public void A_deleted_quota_leaves_the_grid_and_one_already_gone_is_reported()
+        {
+            db.Exec("insert into seats (department_id, study_type, branch_id, acceptance_channel, seats_no) values (7901, 1, 79, 79, 3), (7901, 2, 79, 79, 4)");
+            string first = Convert.ToString(Quota("id", 7901, 1)), second = Convert.ToString(Quota("id", 7901, 2));
+            try
+            {
+                Session.Start("1", "مدير النظام", "0");
+                Ui.Run(() =>
+                {
+                    using (MainWindow main = new MainWindow())
+                    {
+                        Seats screen = Open(main);
+                        DataGridView grid = Ui.Find<DataGridView>(screen, "dataGridView1");
+                        Input.Click(Ui.Find<Control>(screen, "bunifuFlatButton1"));
+                        Func<string, int> row = id => grid.Rows.Cast<DataGridViewRow>().Single(r => Convert.ToString(r.Cells[0].Value) == id).Index;
+                        Ui.WaitFor(() => grid.Rows.Count > 0);
+                        using (Ui.Answer("نعم"))
+                            ClickCell(grid, 8, row(first));
+                        Assert.Null(Quota("id", 7901, 1));
+                        Assert.DoesNotContain(grid.Rows.Cast<DataGridViewRow>(), r => Convert.ToString(r.Cells[0].Value) == first);
+
+                        // another desk deletes the second quota while this grid still lists it
+                        db.Exec("delete from seats where id = @p0", second);
+                        using (Ui.Answer("نعم"))
+                        using (var told = Ui.Answer("موافق"))
+                        {
+                            ClickCell(grid, 8, row(second));
+                            Assert.Contains(told.Said, s => s.Contains("لا يمكن الحذف"));
+                        }
+                    }
+                });
+            }
+            finally { db.Exec("delete from seats where department_id = 7901"); }
+        }
+
+        [Fact]
         public void A_repeated_combination_is_refused_on_add_and_on_edit()
         {
             db.Exec("insert into seats (department_id, study_type, branch_id, acceptance_channel, seats_no) values (7902, 1, 79, 79, 5), (7902, 2, 79, 79, 6)");
