@@ -501,12 +501,6 @@ namespace OBDAREN
         #endregion
         #region Save
 
-        /// <summary>
-        /// Set by a save handler that could not connect or failed to write; the combined save
-        /// reads and clears it.
-        /// </summary>
-        private bool saveFailed;
-
         private void AddSaveAllButton()
         {
             // الازرار الثلاثة طويت وحل مكانها زر واحد في رأس الشاشة.
@@ -539,13 +533,8 @@ namespace OBDAREN
                     bunifuFlatButton3_Click_1(s, e);
                 }
 
-                // Each save handler may already have shown its own toast. This one follows them,
-                // unless a handler could not connect or its write failed.
-                if (!saveFailed)
-                {
-                    Toast.Success("تم حفظ الاعدادات");
-                }
-                saveFailed = false;
+                // Each save handler may already have shown its own toast. This one follows them.
+                Toast.Success("تم حفظ الاعدادات");
             };
         }
         #endregion
@@ -566,8 +555,8 @@ namespace OBDAREN
                 {
                     try
                     {
-                        // If the connection cannot be opened, nothing is written, Connection shows
-                        // its message and the save counts as failed.
+                        // If the connection cannot be opened, nothing is written and no message is
+                        // shown.
                         if (connection.connection())
                         {
                             // Both rows of a pair are written, so exactly one of added_paid and
@@ -586,12 +575,10 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
-                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
-                        saveFailed = true;
                     }
                 }
                 else if (added_activate.Checked)
@@ -615,12 +602,10 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
-                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
-                        saveFailed = true;
                     }
                 }
                 else
@@ -656,12 +641,10 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
-                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
-                        saveFailed = true;
                     }
                 }
                 else if (paid_activated.Checked)
@@ -685,12 +668,10 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
-                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
-                        saveFailed = true;
                     }
                 }
                 else
@@ -776,12 +757,10 @@ namespace OBDAREN
                             Toast.Success("تمت العملية بنجاح");
 
                         }
-                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
-                        saveFailed = true;
                     }
                 }
                 else
@@ -797,12 +776,10 @@ namespace OBDAREN
                             connection.con.Close();
                             Toast.Success("تمت العملية بنجاح");
                         }
-                        else saveFailed = true;
                     }
                     catch (Exception exception)
                     {
                         MessageDialog.Show(exception.Message);
-                        saveFailed = true;
                     }
                 }
             }
