@@ -224,7 +224,8 @@ namespace OBDAREN.Modeller
 
 
         /// <summary>
-        /// Returns 1 when the paid count does not exceed the seat count, and 0 otherwise.
+        /// Returns 1 when the paid count does not exceed the seat count, 0 otherwise, and 2 when
+        /// seats_no reads as empty.
         /// </summary>
         public int get_accroding_payment(string student_id)
         {
@@ -235,6 +236,7 @@ namespace OBDAREN.Modeller
             accroding_payment_arraylist = get_student_info(student_id);
             seat_no = get_seats(accroding_payment_arraylist);
             reserved_no = all_checking_payment(accroding_payment_arraylist);
+            if (seat_no == "") return 2;
             int return_val = int.Parse(seat_no);
             if (int.Parse(reserved_no) <= return_val)
             {
@@ -338,8 +340,9 @@ namespace OBDAREN.Modeller
 
 
         /// <summary>
-        /// Counts each student in the group once, however many payment rows they have. Returns ""
-        /// when a group field is empty. This read has no try/catch, so SQL errors reach the caller.
+        /// Counts each student in the group once, however many payment rows they have. Returns "0"
+        /// when a group field is empty, as get_seats does. This read has no try/catch, so SQL
+        /// errors reach the caller.
         /// </summary>
         public String all_checking_payment(ArrayList seats_info)
         {
@@ -378,7 +381,7 @@ namespace OBDAREN.Modeller
 
 
 
-            return "";
+            return "0";
 
 
         }
@@ -426,7 +429,7 @@ namespace OBDAREN.Modeller
 
 
 
-            return "";
+            return "0";
 
 
         }
@@ -520,7 +523,12 @@ namespace OBDAREN.Modeller
                     lockCmd.Parameters.AddWithValue("@LockMode", "Exclusive");
                     lockCmd.Parameters.AddWithValue("@LockOwner", "Transaction");
                     lockCmd.Parameters.AddWithValue("@LockTimeout", 15000);
+                    SqlParameter lockStatus = lockCmd.Parameters.Add("@ReturnValue", System.Data.SqlDbType.Int);
+                    lockStatus.Direction = System.Data.ParameterDirection.ReturnValue;
                     lockCmd.ExecuteNonQuery();
+                    // A negative status (timeout, cancel, deadlock) means the lock was not granted;
+                    // the catch below rolls back and reports it.
+                    if ((int)lockStatus.Value < 0) throw new TimeoutException("تعذر حجز المقاعد لأن مستخدما اخر يقوم بالتفعيل، يرجى المحاولة مرة اخرى");
                 }
 
                 // The row updates only while the group's activated count is below seats_no. A

@@ -25,6 +25,7 @@ namespace OBDAREN.Modeller
 
         public ArrayList get_colleges()
         {
+            col_array_list.Clear();
             using (Connection s = new Connection())
             {
                 if (s.connection())

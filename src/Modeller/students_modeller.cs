@@ -1763,9 +1763,9 @@ namespace OBDAREN.Modeller
                         }
                         cs.con.Close();
                     }
-                    catch (Exception)
+                    catch (Exception ex)
                     {
-                        
+                        DbError.Report(ex);
                     }
                 }
 

@@ -334,6 +334,39 @@ namespace OBDAREN.Tests
         }
 
         [Fact]
+        public void Extend_under_seat_checks_refuses_a_student_without_a_branch_or_channel()
+        {
+            long noBranch = Student("وعد تمديدبلافرع"), noChannel = Student("نادر تمديدبلاقناة");
+            db.Exec("update students set branch_id = NULL where student_id = @p0", noBranch);
+            db.Exec("update students set acceptance_channel_id = NULL where student_id = @p0", noChannel);
+            try
+            {
+                foreach (var check in new[] { Tuple.Create(noBranch, "added_activate"), Tuple.Create(noChannel, "added_paid") })
+                {
+                    db.Exec("update setting set is_active = case when indc_name in ('restriction', @p0) then 1 else 0 end " +
+                            "where indc_name in ('restriction', 'added_paid', 'added_activate')", check.Item2);
+                    Ui.Run(() =>
+                    {
+                        Session.Start("1", "مدير النظام", "1");
+                        using (var window = new MainWindow())
+                        using (var ok = Ui.Answer("موافق"))
+                        {
+                            All_Students screen = Open(window);
+                            Search(screen, check.Item1.ToString());
+                            ClickCell(screen, 0, 18);
+                            Assert.Contains("جميع المقاعد ممتلئة", ok.Said.Last());
+                        }
+                    });
+                    Assert.Equal(0, Convert.ToInt32(db.Scalar("select count(*) from expiration where student_id = @p0", check.Item1)));
+                }
+            }
+            finally
+            {
+                db.Exec("update setting set is_active = 0 where indc_name in ('restriction', 'added_paid', 'added_activate')");
+            }
+        }
+
+        [Fact]
         public void A_withdrawal_user_withdraws_a_student_who_leaves_the_list()
         {
             long number = Student("هاني انسحابفحص", activation: 1);
