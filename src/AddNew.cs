@@ -328,13 +328,12 @@ namespace OBDAREN
                     // N0 rounds to a whole number and adds group separators in the current
                     // culture. For example, with en-US, "1234567.6" becomes "1,234,568".
                     num = string.Format(System.Globalization.CultureInfo.CurrentCulture, "{0:N0}", x);
+                    decimal value = decimal.Parse(num, System.Globalization.NumberStyles.Currency);
                 }
                 else
                 {
                     num = string.Empty;
                 }
-
-                decimal value = decimal.Parse(num, System.Globalization.NumberStyles.Currency);
             }
 
             return num;

@@ -51,6 +51,7 @@ namespace OBDAREN
             error_fail.Visible = false;
             error_acceptance_year.Visible = false;
             error_form_mo.Visible = false;
+            error_acceptance_gate.Visible = false;
             if (text_fullname.Text == "")
             {
                 error_name.Visible = true;
@@ -223,6 +224,7 @@ namespace OBDAREN
                 error_fail.Visible = false;
                 error_acceptance_year.Visible = false;
                 error_form_mo.Visible = false;
+                error_acceptance_gate.Visible = false;
                 get_data(text_search.Text);
             }
         }
@@ -316,18 +318,19 @@ namespace OBDAREN
 
         private void bunifuFlatButton1_Click_1(object sender, EventArgs e)
         {
-            // Student numbers must be exactly 8 characters long. Anything else stops before any
-            // data is prepared or sent.
-            if (text_search.Text.Length != 8)
+            // Student numbers must be exactly 8 characters long and be the number get_data loaded
+            // the form for; one typed afterwards without Enter, or one that no search found, is
+            // not. Anything else stops before any data is prepared or sent.
+            if (text_search.Text.Length != 8 || artt.Count == 0 || text_search.Text != student_id)
             {
                 MessageDialog.Show("رقم الطالب غير صحيح يرجى ادخال الرقم الصحيح");
                 return;
             }
             // Validation and the Yes/No prompt come first: PrepareDataToUpdate submits the record
             // only when the form is valid or the user answers Yes. Its code only picks the
-            // message below: 1 means saved locally only, 2 means saved locally and on the portal,
-            // and 3 means the portal refused and portalReason holds its reply. Any other value
-            // gets the generic error.
+            // message below: 1 means the portal took the record but the local save failed, 2 means
+            // saved on the portal and locally, and 3 means the portal refused and portalReason
+            // holds its reply. Any other value gets the generic error.
             int val_status = validation();
             int update_result = val_status == 0 ? PrepareDataToUpdate() : 0;
             if (val_status == 0)
@@ -343,6 +346,12 @@ namespace OBDAREN
                     ClearAllFields();
                     return;
                 }
+                else if (update_result == 1)  //  Update Portal Only
+                {
+                    MessageDialog.Show("تم تحديث معلومات الطالب في سيرفر التسجيل فقط");
+                    ClearAllFields();
+                    return;
+                }
                 else if (update_result == 3)
                 {
                     MessageDialog.Show("لم ترفع البيانات على نظام التسجيل" + Environment.NewLine + portalReason, "رد موقع الجامعة", MessageBoxButtons.OK, MessageBoxIcon.Hand);
@@ -351,9 +360,8 @@ namespace OBDAREN
                 MessageDialog.Show("حدثت مشكلة, يرجى اعادة المحاولة مرة اخرى");
                 return;
             }
-            // The prompts only cover status 1 and 2. Status 3, with both kinds of field missing,
-            // reaches the end of the method without a message or a submission.
-            if (val_status == 1)
+            // Status 3, with both kinds of field missing, gets the question about the basic fields.
+            if (val_status == 1 || val_status == 3)
             {
                 var result = MessageDialog.Show("هناك معلومات اساسية مفقودة, هل تريد الاستمرار؟", "!!! انتباه", MessageBoxButtons.YesNo);
                 if (result == DialogResult.Yes)

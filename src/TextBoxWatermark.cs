@@ -23,6 +23,9 @@ namespace OBDAREN
         {
         }
 
+        // The colour last asked for through ForeColor; empty until then.
+        private Color textColor;
+
         /// <summary>
         /// Hides rather than overrides ForeColor, so only calls made through a TextBoxWatermark
         /// reference reach this setter.
@@ -32,8 +35,8 @@ namespace OBDAREN
             get { return base.ForeColor; }
             set
             {
-                // Checked only when the colour is set; later typing does not change the colour
-                // back.
+                // An empty box shows gray; OnTextChanged gives typed text the colour asked for.
+                textColor = value;
                 if (this.Text == "")
                 {
                     base.ForeColor = Color.Gray;
@@ -52,6 +55,11 @@ namespace OBDAREN
         }
 
         #region [Control Events]
+        protected override void OnTextChanged(EventArgs e)
+        {
+            if (this.Text != "" && !textColor.IsEmpty) base.ForeColor = textColor;
+            base.OnTextChanged(e);
+        }
         #endregion Control Events
     }
 }

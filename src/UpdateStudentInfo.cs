@@ -719,11 +719,10 @@ namespace OBDAREN
                 if(Double.TryParse(num, out b))
                 {
                     num = string.Format(CultureInfo.CurrentCulture, "{0:N0}", b);
+                    decimal amount = decimal.Parse(num, NumberStyles.Currency);
                 }
 
                 else num = string.Empty;
-
-                decimal amount = decimal.Parse(num, NumberStyles.Currency);
             }
 
             return num;

@@ -149,6 +149,12 @@ namespace OBDAREN.Tests
         }
 
         [Fact]
+        public void Formatting_text_that_is_no_number_gives_empty_text()
+        {
+            WithAddNew(form => Assert.Equal("", form.numberformat("abc")));
+        }
+
+        [Fact]
         public void A_save_after_a_failed_one_shows_success()
         {
             Student(95009005, 501, "95000015", "950000000015");

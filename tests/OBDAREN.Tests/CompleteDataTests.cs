@@ -214,6 +214,84 @@ namespace OBDAREN.Tests
             Assert.Equal(HttpStatusCode.OK, Unmatch("81000006"));
         }
 
+        // With a basic and a further field missing, the question about the basic ones comes first and
+        // "لا" sends nothing; once the gate is chosen, its marker goes while the address's stays.
+        [Fact]
+        public void Both_kinds_of_missing_field_are_asked_about_and_a_chosen_gate_loses_its_marker()
+        {
+            AddStudent("81000007", "810007");
+            Ui.Run(() =>
+            {
+                using var main = new MainWindow();
+                CompleteData2 screen = OpenScreen(main);
+                Search(screen, "81000007");
+                ComboBox gate = Ui.Find<ComboBox>(screen, "comboBox_acceptance_gate");
+                gate.SelectedIndex = -1;
+                Ui.Find<TextBox>(screen, "textBox_address").Text = "";
+                using (var no = Ui.Answer("لا"))
+                {
+                    Press(screen, "bunifuFlatButton1");
+                    Assert.Contains("معلومات اساسية مفقودة", no.Said.Single());
+                }
+                Assert.True(Ui.Find<Label>(screen, "error_acceptance_gate").Visible);
+                gate.SelectedIndex = gate.FindStringExact("نافذة التدقيق");
+                using (Ui.Answer("لا")) Press(screen, "bunifuFlatButton1");
+                Assert.False(Ui.Find<Label>(screen, "error_acceptance_gate").Visible);
+                Assert.True(Ui.Find<Label>(screen, "error_address").Visible);
+            });
+            Assert.Equal(0L, Convert.ToInt64(db.Scalar("select [checked] from students where student_id = 81000007")));
+            Assert.Equal(HttpStatusCode.NotFound, Unmatch("81000007"));
+        }
+
+        // The portal takes the record, but the exam number belongs to another student here, so the local save fails.
+        [Fact]
+        public void A_record_the_portal_takes_but_the_local_save_refuses_is_reported_as_such()
+        {
+            AddStudent("81000009", "810009");
+            AddStudent("81000010", "810010");
+            Ui.Run(() =>
+            {
+                using var main = new MainWindow();
+                CompleteData2 screen = OpenScreen(main);
+                Search(screen, "81000009");
+                Ui.Find<TextBox>(screen, "text_exam_no").Text = "810010";
+                using (var ok = Ui.Answer("موافق"))
+                {
+                    Press(screen, "bunifuFlatButton1");
+                    Assert.Equal("تم تحديث معلومات الطالب في سيرفر التسجيل فقط", ok.Said.Last());
+                }
+            });
+            Assert.Equal(0L, Convert.ToInt64(db.Scalar("select [checked] from students where student_id = 81000009")));
+        }
+
+        // The record on the form goes only to the student it was loaded for: not to a number typed
+        // afterwards without Enter, nor to a number whose search found nobody.
+        [Fact]
+        public void An_update_goes_only_to_the_student_loaded_on_the_form()
+        {
+            AddStudent("81000011", "810011");
+            AddStudent("81000012", "810012");
+            AddStudent("81000013", "810013", revertStatus: 1);
+            Ui.Run(() =>
+            {
+                using var main = new MainWindow();
+                CompleteData2 screen = OpenScreen(main);
+                Search(screen, "81000011");
+                using (var ok = Ui.Answer("موافق"))
+                {
+                    Ui.Find<TextBox>(screen, "text_search").Text = "81000012";
+                    Press(screen, "bunifuFlatButton1");
+                    Search(screen, "81000011");
+                    Search(screen, "81000013");
+                    Press(screen, "bunifuFlatButton1");
+                    Assert.Equal(2, ok.Said.Count(s => s == "رقم الطالب غير صحيح يرجى ادخال الرقم الصحيح"));
+                }
+            });
+            Assert.Equal(0L, Convert.ToInt64(db.Scalar("select count(*) from students where student_id between 81000011 and 81000013 and [checked] = 1")));
+            Assert.Equal("طالب 81000012", db.Scalar("select full_name from students where student_id = 81000012"));
+            Assert.Equal("طالب 81000013", db.Scalar("select full_name from students where student_id = 81000013"));
+        }
+
         [Fact]
         public void A_student_whose_only_payment_is_reverted_is_refused()
         {
