@@ -71,11 +71,6 @@ namespace OBDAREN
 
         private void bunifuFlatButton1_Click(object sender, EventArgs e)
         {
-            if (combo_channel.SelectedItem == null || combo_dep.SelectedItem == null || combo_study_type.SelectedItem == null || combo_branch.SelectedItem == null)
-            {
-                MessageDialog.Show("يجب ملئ الحقول كافة");
-                return;
-            }
             string seat_channel = ((dynamic)combo_channel.SelectedItem).Value.ToString();
             string seat_dep = ((dynamic)combo_dep.SelectedItem).Value.ToString();
             string seat_study_type = ((dynamic)combo_study_type.SelectedItem).Value.ToString();
