@@ -24,9 +24,6 @@ Public Class Form1
 
         ' While this box is checked, the counter still advances but no image is captured or saved.
         If CheckBox1.Checked = True Then
-            Dim astring As String = fileDIR.Text
-            Dim bstring As String = FileNUM.Text
-            Dim cstring As String = fileTYPE.Text
             FileNUM.Text = FileNUM.Text + 1
         Else
             ' Only the primary screen is captured, starting at its top-left corner, so other
