@@ -4,11 +4,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.NotifyIcon1.Visible = False
 
-        Dim sDir As String
-
-        sDir = fileDIR.Text
-
-        Dim dirInfo As New IO.DirectoryInfo(sDir)
+        Dim dirInfo As New IO.DirectoryInfo(fileDIR.Text)
 
         If dirInfo.Exists Then
             fileDIR.Text = "C:\belvirel\saved"
@@ -32,16 +28,14 @@ Public Class Form1
             Dim g As Graphics = Graphics.FromImage(capturedimage)
             Try
                 g.CopyFromScreen(New Point(0, 0), New Point(0, 0), New Size(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height))
-                Dim astring As String = fileDIR.Text
-                Dim bstring As String = FileNUM.Text
-                Dim cstring As String = fileTYPE.Text
+                Dim number As String = FileNUM.Text
                 ' VB converts the text to a number, adds 1 and stores the result back as text, so "5"
                 ' becomes "6". Text that isn't a number throws here. The box is disabled, so the user
                 ' can't type into it.
                 FileNUM.Text = FileNUM.Text + 1
                 ' The file goes inside the folder: "C:\belvirel\saved" with "0.BMP" gives
                 ' "C:\belvirel\saved\0.BMP".
-                capturedimage.Save(IO.Path.Combine(astring, bstring & cstring))
+                capturedimage.Save(IO.Path.Combine(fileDIR.Text, number & fileTYPE.Text))
             Finally
                 g.Dispose()
                 capturedimage.Dispose()
