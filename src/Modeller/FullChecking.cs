@@ -494,7 +494,7 @@ namespace OBDAREN.Modeller
 
             cl.cmd.CommandType = System.Data.CommandType.Text;
 
-            int result = (int)cl.cmd.ExecuteNonQuery();
+            int result = cl.cmd.ExecuteNonQuery();
             // An audit entry is written only when a row actually changed. The value "1" is logged
             // as activation and any other value as deactivation.
             if (result > 0) Audit.Log(value == "1" ? "تفعيل طالب" : "الغاء تفعيل طالب", student_id, accept_gate);
@@ -625,7 +625,7 @@ from students s where s.student_id =@student_id", cl.con);
 
             cl.cmd.CommandType = System.Data.CommandType.Text;
 
-            int result = (int)cl.cmd.ExecuteNonQuery();
+            int result = cl.cmd.ExecuteNonQuery();
             if (result > 0) Audit.Log("تدقيق: مطابق", student_id, null);
             return result;
         }
@@ -654,7 +654,7 @@ from students s where s.student_id =@student_id", cl.con);
 
             cl.cmd.CommandType = System.Data.CommandType.Text;
 
-            int result = (int)cl.cmd.ExecuteNonQuery();
+            int result = cl.cmd.ExecuteNonQuery();
             if (result > 0) Audit.Log("تدقيق: غير مطابق", student_id, un_check_reason);
             return result;
         }
