@@ -42,7 +42,6 @@ namespace OBDAREN.Modeller
                     using var dr = cmdEvent.ExecuteReader();
                     while (dr.Read())
                     {
-                        var modeller = new students_modeller();
                         is_active = dr["is_active"].ToString();
                     }
                     cl.con.Close();

@@ -1792,7 +1792,6 @@ namespace OBDAREN.Modeller
                         {
                             while (dr.Read())
                             {
-                                students_modeller student_inf = new students_modeller();
                                 username_ = dr["fullname"].ToString();
                             }
                         }
