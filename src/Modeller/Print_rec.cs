@@ -24,8 +24,8 @@ namespace OBDAREN.Modeller
             }
             var modelle=((students_modeller)current_students[0]);
             // Builds text such as "College / Dept...1" from the raw study_type value.
-            string depir = modelle.college_name + " / " + modelle.department_name + "..." + modelle.study_type;
-            XtraReport2 report = new XtraReport2(modelle.student_id, modelle.full_name, depir, modelle.date, modelle.user_name, numberformat(modelle.dep_amount), modelle.channel_name);
+            string department = modelle.college_name + " / " + modelle.department_name + "..." + modelle.study_type;
+            XtraReport2 report = new XtraReport2(modelle.student_id, modelle.full_name, department, modelle.date, modelle.user_name, numberformat(modelle.dep_amount), modelle.channel_name);
 
             // A single placeholder item gives the report exactly one row to render. The receipt
             // values come from the constructor arguments.
