@@ -283,25 +283,25 @@ namespace OBDAREN.Modeller
         {
             using Connection cl = new Connection();
             cl.connection();
-            String dep_name = "";
+            String dep_id = "";
             String stype = "";
             String branch = "";
             String chnnel = "";
 
             // Precondition: a non-empty list whose first item is a students_modeller. Only that
             // first item is used.
-            dep_name = ((students_modeller)seats_info[0]).department_id;
+            dep_id = ((students_modeller)seats_info[0]).department_id;
             stype = ((students_modeller)seats_info[0]).study_type;
             branch = ((students_modeller)seats_info[0]).branch_id;
             chnnel = ((students_modeller)seats_info[0]).channel_id;
-            if (dep_name == "" || stype == "" || branch == "" || chnnel == "")
+            if (dep_id == "" || stype == "" || branch == "" || chnnel == "")
             {
                 MessageDialog.Show("لا توجد عدد مقاعد مضافة لهذه الاختيارات");
             }
             else
             {
                 SqlCommand cmdEvent = new SqlCommand("select seats_no  from seats where department_id =@dep and study_type =@stype and branch_id =@brn and acceptance_channel=@chn", cl.con);
-                cmdEvent.Parameters.AddWithValue("@dep", dep_name);
+                cmdEvent.Parameters.AddWithValue("@dep", dep_id);
                 cmdEvent.Parameters.AddWithValue("@stype", stype);
                 cmdEvent.Parameters.AddWithValue("@brn", branch);
                 cmdEvent.Parameters.AddWithValue("@chn", chnnel);
@@ -347,23 +347,23 @@ namespace OBDAREN.Modeller
         {
             using Connection cl = new Connection();
             cl.connection();
-            String dep_name = "";
+            String dep_id = "";
             String stype = "";
             String branch = "";
             String chnnel = "";
 
-            dep_name = ((students_modeller)seats_info[0]).department_id;
+            dep_id = ((students_modeller)seats_info[0]).department_id;
             stype = ((students_modeller)seats_info[0]).study_type;
             branch = ((students_modeller)seats_info[0]).branch_id;
             chnnel = ((students_modeller)seats_info[0]).channel_id;
-            if (dep_name == "" || stype == "" || branch == "" || chnnel == "")
+            if (dep_id == "" || stype == "" || branch == "" || chnnel == "")
             {
                 MessageDialog.Show("لا توجد عدد مقاعد مضافة لهذه الاختيارات");
             }
             else
             {
                 SqlCommand cmdEvent = new SqlCommand(@"SELECT  count(DISTINCT students.id) as reserved_no FROM students inner join payments on payments.student_id=students.student_id where students.department_id =@dep and students.study_type =@stype and students.branch_id = @brn and students.acceptance_channel_id = @chn and  students.is_active = 0 and students.insehab =0", cl.con);
-                cmdEvent.Parameters.AddWithValue("@dep", dep_name);
+                cmdEvent.Parameters.AddWithValue("@dep", dep_id);
                 cmdEvent.Parameters.AddWithValue("@stype", stype);
                 cmdEvent.Parameters.AddWithValue("@brn", branch);
                 cmdEvent.Parameters.AddWithValue("@chn", chnnel);
@@ -395,23 +395,23 @@ namespace OBDAREN.Modeller
         {
             using Connection cl = new Connection();
             cl.connection();
-            String dep_name = "";
+            String dep_id = "";
             String stype = "";
             String branch = "";
             String chnnel = "";
 
-            dep_name = ((students_modeller)seats_info[0]).department_id;
+            dep_id = ((students_modeller)seats_info[0]).department_id;
             stype = ((students_modeller)seats_info[0]).study_type;
             branch = ((students_modeller)seats_info[0]).branch_id;
             chnnel = ((students_modeller)seats_info[0]).channel_id;
-            if (dep_name == "" || stype == "" || branch == "" || chnnel == "")
+            if (dep_id == "" || stype == "" || branch == "" || chnnel == "")
             {
                 MessageDialog.Show("لا توجد عدد مقاعد مضافة لهذه الاختيارات");
             }
             else
             {
                 SqlCommand cmdEvent = new SqlCommand(@"SELECT  count(DISTINCT students.id) as reserved_no FROM students  where students.department_id =@dep and students.study_type =@stype and students.branch_id =@brn and students.acceptance_channel_id =@chn and students.is_active = 0 and students.activation=1 and students.insehab =0 ;", cl.con);
-                cmdEvent.Parameters.AddWithValue("@dep", dep_name);
+                cmdEvent.Parameters.AddWithValue("@dep", dep_id);
                 cmdEvent.Parameters.AddWithValue("@stype", stype);
                 cmdEvent.Parameters.AddWithValue("@brn", branch);
                 cmdEvent.Parameters.AddWithValue("@chn", chnnel);
