@@ -236,8 +236,8 @@ namespace OBDAREN.Modeller
             seat_no = get_seats(accroding_payment_arraylist);
             reserved_no = all_checking_payment(accroding_payment_arraylist);
             if (seat_no == "") return 2;
-            int return_val = int.Parse(seat_no);
-            if (int.Parse(reserved_no) <= return_val)
+            int seat_no_int = int.Parse(seat_no);
+            if (int.Parse(reserved_no) <= seat_no_int)
             {
                 return 1;
             }
@@ -260,8 +260,8 @@ namespace OBDAREN.Modeller
             reserved_no = all_checking_activated(accroding_activation_arraylist);
             if (seat_no != "")
             {
-                int return_val_activation = int.Parse(seat_no);
-                if (int.Parse(reserved_no) >= return_val_activation)
+                int seat_no_int = int.Parse(seat_no);
+                if (int.Parse(reserved_no) >= seat_no_int)
                 {
                     return 1;
                 }
