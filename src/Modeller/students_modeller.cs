@@ -769,15 +769,15 @@ namespace OBDAREN.Modeller
             using (Connection cs = new Connection())
             {
                 foundstudent.Clear();
-                string query, col_query, dep_query, study_query, check_query, col_query2;
+                string query, chan_query, dep_query, study_query, check_query, col_query2;
                 query = " students.is_active =0  ";
                 if (chan != "")
                 {
-                    col_query = " and students.acceptance_channel_id =@chan";
+                    chan_query = " and students.acceptance_channel_id =@chan";
                 }
                 else
                 {
-                    col_query = "";
+                    chan_query = "";
                 }
                 if (col != "")
                 {
@@ -811,7 +811,7 @@ namespace OBDAREN.Modeller
                 {
                     check_query = "";
                 }
-                string combind = query + col_query + dep_query + study_query + check_query + col_query2;
+                string combind = query + chan_query + dep_query + study_query + check_query + col_query2;
                 Console.WriteLine(combind);
 
                 // search live all students with where clause end with '% keyword %' 
@@ -854,17 +854,17 @@ namespace OBDAREN.Modeller
             using (Connection cs = new Connection())
             {
                 foundstudent.Clear();
-                string query, col_query, dep_query, study_query, check_query, col_query2;
+                string query, chan_query, dep_query, study_query, check_query, col_query2;
                 // This is the same filter logic as tasgeel_sta, with checked = 1 always required.
                 // The gate, when given, also requires activation = 1.
                 query = " students.is_active =0 and  students.checked =1 ";
                 if (chan != "")
                 {
-                    col_query = " and students.acceptance_channel_id =@chan";
+                    chan_query = " and students.acceptance_channel_id =@chan";
                 }
                 else
                 {
-                    col_query = "";
+                    chan_query = "";
                 }
                 if (col != "")
                 {
@@ -898,7 +898,7 @@ namespace OBDAREN.Modeller
                 {
                     check_query = "";
                 }
-                string combind = query + col_query + dep_query + study_query + check_query + col_query2;
+                string combind = query + chan_query + dep_query + study_query + check_query + col_query2;
                 Console.WriteLine(combind);
 
                 // search live all students with where clause end with '% keyword %' 
@@ -938,7 +938,7 @@ namespace OBDAREN.Modeller
             using (Connection cs = new Connection())
             {
                 foundstudent.Clear();
-                string query, col_query, dep_query, study_query, check_query, col_query2;
+                string query, chan_query, dep_query, study_query, check_query, col_query2;
                 // check_query stays empty, so the gate argument never filters this count.
                 // COUNT(DISTINCT ...) is needed because the join yields one row per non-reverted
                 // payment.
@@ -946,11 +946,11 @@ namespace OBDAREN.Modeller
                 check_query = "";
                 if (chan != "")
                 {
-                    col_query = " and students.acceptance_channel_id =@chan";
+                    chan_query = " and students.acceptance_channel_id =@chan";
                 }
                 else
                 {
-                    col_query = "";
+                    chan_query = "";
                 }
                 if (col != "")
                 {
@@ -976,7 +976,7 @@ namespace OBDAREN.Modeller
                 {
                     study_query = "";
                 }
-                string combind = query + col_query + dep_query + study_query + check_query + col_query2;
+                string combind = query + chan_query + dep_query + study_query + check_query + col_query2;
 
                 // search live all students with where clause end with '% keyword %' 
                 if (cs.connection())
