@@ -118,28 +118,28 @@ namespace OBDAREN.Modeller
             using (Connection s_c = new Connection())
             {
                 string base_str = "";
-                string c = "";
-                string d = "";
-                string e = "";
+                string channel_query = "";
+                string dep_query = "";
+                string branch_query = "";
                 // This always-true condition gives each optional " and ..." clause a left-hand
                 // side, so the WHERE clause is valid even when no filter is set.
                 base_str = " seats.id > 0 ";
                 if(channel_id != "")
                 {
-                    c = " and seats.acceptance_channel =@channel_id";
+                    channel_query = " and seats.acceptance_channel =@channel_id";
                 }
                 if (dep_id != "")
                 {
-                    d = " and seats.department_id =@dep_id";
+                    dep_query = " and seats.department_id =@dep_id";
                 }
                 if (branch_id != "")
                 {
-                    e = " and seats.branch_id =@branch_id";
+                    branch_query = " and seats.branch_id =@branch_id";
                 }
 
                 // Only fixed fragments go into the SQL text. All input values go through
                 // parameters.
-                var query = string.Format("{0}{1}{2}{3}", base_str, c, d, e);
+                var query = string.Format("{0}{1}{2}{3}", base_str, channel_query, dep_query, branch_query);
                 Console.WriteLine(query);
                 if (s_c.connection() == true)
                 {
