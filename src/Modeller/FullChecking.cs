@@ -42,7 +42,6 @@ namespace OBDAREN.Modeller
                     using var dr = cmdEvent.ExecuteReader();
                     while (dr.Read())
                     {
-                        var modeller = new students_modeller();
                         is_active = dr["is_active"].ToString();
                     }
                     cl.con.Close();
@@ -237,8 +236,8 @@ namespace OBDAREN.Modeller
             seat_no = get_seats(accroding_payment_arraylist);
             reserved_no = all_checking_payment(accroding_payment_arraylist);
             if (seat_no == "") return 2;
-            int return_val = int.Parse(seat_no);
-            if (int.Parse(reserved_no) <= return_val)
+            int seat_no_int = int.Parse(seat_no);
+            if (int.Parse(reserved_no) <= seat_no_int)
             {
                 return 1;
             }
@@ -261,8 +260,8 @@ namespace OBDAREN.Modeller
             reserved_no = all_checking_activated(accroding_activation_arraylist);
             if (seat_no != "")
             {
-                int return_val_activation = int.Parse(seat_no);
-                if (int.Parse(reserved_no) >= return_val_activation)
+                int seat_no_int = int.Parse(seat_no);
+                if (int.Parse(reserved_no) >= seat_no_int)
                 {
                     return 1;
                 }
@@ -284,25 +283,25 @@ namespace OBDAREN.Modeller
         {
             using Connection cl = new Connection();
             cl.connection();
-            String dep_name = "";
+            String dep_id = "";
             String stype = "";
             String branch = "";
             String chnnel = "";
 
             // Precondition: a non-empty list whose first item is a students_modeller. Only that
             // first item is used.
-            dep_name = ((students_modeller)seats_info[0]).department_id;
+            dep_id = ((students_modeller)seats_info[0]).department_id;
             stype = ((students_modeller)seats_info[0]).study_type;
             branch = ((students_modeller)seats_info[0]).branch_id;
             chnnel = ((students_modeller)seats_info[0]).channel_id;
-            if (dep_name == "" || stype == "" || branch == "" || chnnel == "")
+            if (dep_id == "" || stype == "" || branch == "" || chnnel == "")
             {
                 MessageDialog.Show("لا توجد عدد مقاعد مضافة لهذه الاختيارات");
             }
             else
             {
                 SqlCommand cmdEvent = new SqlCommand("select seats_no  from seats where department_id =@dep and study_type =@stype and branch_id =@brn and acceptance_channel=@chn", cl.con);
-                cmdEvent.Parameters.AddWithValue("@dep", dep_name);
+                cmdEvent.Parameters.AddWithValue("@dep", dep_id);
                 cmdEvent.Parameters.AddWithValue("@stype", stype);
                 cmdEvent.Parameters.AddWithValue("@brn", branch);
                 cmdEvent.Parameters.AddWithValue("@chn", chnnel);
@@ -348,23 +347,23 @@ namespace OBDAREN.Modeller
         {
             using Connection cl = new Connection();
             cl.connection();
-            String dep_name = "";
+            String dep_id = "";
             String stype = "";
             String branch = "";
             String chnnel = "";
 
-            dep_name = ((students_modeller)seats_info[0]).department_id;
+            dep_id = ((students_modeller)seats_info[0]).department_id;
             stype = ((students_modeller)seats_info[0]).study_type;
             branch = ((students_modeller)seats_info[0]).branch_id;
             chnnel = ((students_modeller)seats_info[0]).channel_id;
-            if (dep_name == "" || stype == "" || branch == "" || chnnel == "")
+            if (dep_id == "" || stype == "" || branch == "" || chnnel == "")
             {
                 MessageDialog.Show("لا توجد عدد مقاعد مضافة لهذه الاختيارات");
             }
             else
             {
                 SqlCommand cmdEvent = new SqlCommand(@"SELECT  count(DISTINCT students.id) as reserved_no FROM students inner join payments on payments.student_id=students.student_id where students.department_id =@dep and students.study_type =@stype and students.branch_id = @brn and students.acceptance_channel_id = @chn and  students.is_active = 0 and students.insehab =0", cl.con);
-                cmdEvent.Parameters.AddWithValue("@dep", dep_name);
+                cmdEvent.Parameters.AddWithValue("@dep", dep_id);
                 cmdEvent.Parameters.AddWithValue("@stype", stype);
                 cmdEvent.Parameters.AddWithValue("@brn", branch);
                 cmdEvent.Parameters.AddWithValue("@chn", chnnel);
@@ -396,23 +395,23 @@ namespace OBDAREN.Modeller
         {
             using Connection cl = new Connection();
             cl.connection();
-            String dep_name = "";
+            String dep_id = "";
             String stype = "";
             String branch = "";
             String chnnel = "";
 
-            dep_name = ((students_modeller)seats_info[0]).department_id;
+            dep_id = ((students_modeller)seats_info[0]).department_id;
             stype = ((students_modeller)seats_info[0]).study_type;
             branch = ((students_modeller)seats_info[0]).branch_id;
             chnnel = ((students_modeller)seats_info[0]).channel_id;
-            if (dep_name == "" || stype == "" || branch == "" || chnnel == "")
+            if (dep_id == "" || stype == "" || branch == "" || chnnel == "")
             {
                 MessageDialog.Show("لا توجد عدد مقاعد مضافة لهذه الاختيارات");
             }
             else
             {
                 SqlCommand cmdEvent = new SqlCommand(@"SELECT  count(DISTINCT students.id) as reserved_no FROM students  where students.department_id =@dep and students.study_type =@stype and students.branch_id =@brn and students.acceptance_channel_id =@chn and students.is_active = 0 and students.activation=1 and students.insehab =0 ;", cl.con);
-                cmdEvent.Parameters.AddWithValue("@dep", dep_name);
+                cmdEvent.Parameters.AddWithValue("@dep", dep_id);
                 cmdEvent.Parameters.AddWithValue("@stype", stype);
                 cmdEvent.Parameters.AddWithValue("@brn", branch);
                 cmdEvent.Parameters.AddWithValue("@chn", chnnel);
@@ -494,7 +493,7 @@ namespace OBDAREN.Modeller
 
             cl.cmd.CommandType = System.Data.CommandType.Text;
 
-            int result = (int)cl.cmd.ExecuteNonQuery();
+            int result = cl.cmd.ExecuteNonQuery();
             // An audit entry is written only when a row actually changed. The value "1" is logged
             // as activation and any other value as deactivation.
             if (result > 0) Audit.Log(value == "1" ? "تفعيل طالب" : "الغاء تفعيل طالب", student_id, accept_gate);
@@ -625,7 +624,7 @@ from students s where s.student_id =@student_id", cl.con);
 
             cl.cmd.CommandType = System.Data.CommandType.Text;
 
-            int result = (int)cl.cmd.ExecuteNonQuery();
+            int result = cl.cmd.ExecuteNonQuery();
             if (result > 0) Audit.Log("تدقيق: مطابق", student_id, null);
             return result;
         }
@@ -654,7 +653,7 @@ from students s where s.student_id =@student_id", cl.con);
 
             cl.cmd.CommandType = System.Data.CommandType.Text;
 
-            int result = (int)cl.cmd.ExecuteNonQuery();
+            int result = cl.cmd.ExecuteNonQuery();
             if (result > 0) Audit.Log("تدقيق: غير مطابق", student_id, un_check_reason);
             return result;
         }
