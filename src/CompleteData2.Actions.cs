@@ -203,9 +203,9 @@ namespace OBDAREN
         }
         private void text_search_KeyDown_1(object sender, KeyEventArgs e)
         {
-            // Key value 13 is Enter. Stale error markers from the previous record are hidden
-            // before the new record loads.
-            if (e.KeyValue==13)
+            // Stale error markers from the previous record are hidden before the new record
+            // loads.
+            if (e.KeyValue==(int)Keys.Enter)
             {
                 error_name.Visible = false;
                 error_dep.Visible = false;
