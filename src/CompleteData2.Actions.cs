@@ -367,7 +367,7 @@ namespace OBDAREN
                 if (result == DialogResult.Yes)
                 {
                     update_result = PrepareDataToUpdate();
-                    if (update_result == 1)  //  Update Locally Only
+                    if (update_result == 1)  //  Update Portal Only
                     {
                         MessageDialog.Show("تم تحديث معلومات الطالب في سيرفر التسجيل فقط");
                         ClearAllFields();
@@ -401,7 +401,7 @@ namespace OBDAREN
                 if (result == DialogResult.Yes)
                 {
                     update_result = PrepareDataToUpdate();
-                    if (update_result == 1)  //  Update Locally Only
+                    if (update_result == 1)  //  Update Portal Only
                     {
                         MessageDialog.Show("تم تحديث معلومات الطالب في سيرفر التسجيل فقط");
                         ClearAllFields();
