@@ -296,7 +296,7 @@ namespace OBDAREN
             student_id = "";
             student_to_check = "";
             brn = "";
-            channel_id = "";
+            channel_name = "";
             pre_stu_col = "";
             pre_stu_dep = "";
             stu_stype = "";

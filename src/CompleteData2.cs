@@ -16,7 +16,7 @@ namespace OBDAREN
         /// </summary>
         public static string student_id;
         public static string student_to_check;
-        string user_id = "", brn, channel_id, pre_stu_col, pre_stu_dep, stu_stype, gender, city;
+        string user_id = "", brn, channel_name, pre_stu_col, pre_stu_dep, stu_stype, gender, city;
 
         string portalReason = "";
 
@@ -369,9 +369,9 @@ namespace OBDAREN
                     string text = ((Modeller.tasgeel_modeller)artt[0]).full_name;
 
                     lab_student_id.Text = "الرقم الجامعي : " + ((Modeller.tasgeel_modeller)artt[0]).student_id;
-                    // Despite its name, channel_id holds the channel name, and Get_Esstentail_Data
-                    // matches it against channel_name, not id.
-                    this.channel_id = ((Modeller.tasgeel_modeller)artt[0]).acceptance_channel_name;
+                    // Get_Esstentail_Data matches channel_name against each channel's name, not
+                    // its id.
+                    this.channel_name = ((Modeller.tasgeel_modeller)artt[0]).acceptance_channel_name;
                     this.pre_stu_dep = ((Modeller.tasgeel_modeller)artt[0]).department_name;
                     this.pre_stu_col = ((Modeller.tasgeel_modeller)artt[0]).college_name;
 
@@ -381,7 +381,7 @@ namespace OBDAREN
                     this.gender = ((Modeller.tasgeel_modeller)artt[0]).gender;
                     this.city = ((Modeller.tasgeel_modeller)artt[0]).city;
 
-                    // Must run after brn, channel_id, pre_stu_col, pre_stu_dep, stu_stype, gender
+                    // Must run after brn, channel_name, pre_stu_col, pre_stu_dep, stu_stype, gender
                     // and city are set above, because it preselects from them. Each is read with
                     // .Equals, so a null value throws NullReferenceException there.
                     Get_Esstentail_Data();
@@ -494,7 +494,7 @@ namespace OBDAREN
             for (int i = 0; i < channel_array.Count; i++)
             {
                 combo_channel_name.Items.Add(new { Text = ((Modeller.branch_modeller)channel_array[i]).channel_name, Value = ((Modeller.branch_modeller)channel_array[i]).id });
-                if (channel_id.Equals(((Modeller.branch_modeller)channel_array[i]).channel_name))
+                if (channel_name.Equals(((Modeller.branch_modeller)channel_array[i]).channel_name))
                 {
                     combo_channel_name.SelectedIndex = i;
                 }
