@@ -305,7 +305,7 @@ namespace OBDAREN
             //
             //  arrays
             //
-            artt.Clear();
+            student_array.Clear();
             channel_array.Clear();
             college_array.Clear();
             ActiveGate.Clear();
@@ -321,7 +321,7 @@ namespace OBDAREN
             // Student numbers must be exactly 8 characters long and be the number get_data loaded
             // the form for; one typed afterwards without Enter, or one that no search found, is
             // not. Anything else stops before any data is prepared or sent.
-            if (text_search.Text.Length != 8 || artt.Count == 0 || text_search.Text != student_id)
+            if (text_search.Text.Length != 8 || student_array.Count == 0 || text_search.Text != student_id)
             {
                 MessageDialog.Show("رقم الطالب غير صحيح يرجى ادخال الرقم الصحيح");
                 return;

@@ -20,7 +20,7 @@ namespace OBDAREN
 
         string portalReason = "";
 
-        ArrayList artt = new ArrayList();
+        ArrayList student_array = new ArrayList();
         ArrayList channel_array = new ArrayList();
         ArrayList college_array = new ArrayList();
         ArrayList ActiveGate = new ArrayList();
@@ -345,41 +345,41 @@ namespace OBDAREN
                 comboBox_acceptance_gate.SelectedIndex = Iindex;
             }
             student_to_check = "";
-            artt.Clear();
+            student_array.Clear();
             student_id = txt;
             // The length check reads text_search, not txt, so a search of five characters or fewer
             // gets the same message as an unknown student.
             if (text_search.TextLength > 5)
             {
                 Modeller.tasgeel_modeller gs = new Modeller.tasgeel_modeller();
-                artt = gs.Get_Student(student_id);
-                if (artt.Count > 0)
+                student_array = gs.Get_Student(student_id);
+                if (student_array.Count > 0)
                 {
                     // The literal string "null" marks a student with no gate. It is not a null
                     // reference.
-                    if (((Modeller.tasgeel_modeller)artt[0]).acceptance_gate != "null")
+                    if (((Modeller.tasgeel_modeller)student_array[0]).acceptance_gate != "null")
                     {
                         // Gates are matched by display text, so acceptance_gate must hold the gate
                         // name. FindStringExact returns -1 when nothing matches, which leaves no
                         // gate selected.
-                        comboBox_acceptance_gate.SelectedIndex = comboBox_acceptance_gate.FindStringExact(((Modeller.tasgeel_modeller)artt[0]).acceptance_gate);
+                        comboBox_acceptance_gate.SelectedIndex = comboBox_acceptance_gate.FindStringExact(((Modeller.tasgeel_modeller)student_array[0]).acceptance_gate);
                     }
                     else
                         comboBox_acceptance_gate.SelectedIndex = -1;
-                    string text = ((Modeller.tasgeel_modeller)artt[0]).full_name;
+                    string text = ((Modeller.tasgeel_modeller)student_array[0]).full_name;
 
-                    lab_student_id.Text = "الرقم الجامعي : " + ((Modeller.tasgeel_modeller)artt[0]).student_id;
+                    lab_student_id.Text = "الرقم الجامعي : " + ((Modeller.tasgeel_modeller)student_array[0]).student_id;
                     // Get_Esstentail_Data matches channel_name against each channel's name, not
                     // its id.
-                    this.channel_name = ((Modeller.tasgeel_modeller)artt[0]).acceptance_channel_name;
-                    this.pre_stu_dep = ((Modeller.tasgeel_modeller)artt[0]).department_name;
-                    this.pre_stu_col = ((Modeller.tasgeel_modeller)artt[0]).college_name;
+                    this.channel_name = ((Modeller.tasgeel_modeller)student_array[0]).acceptance_channel_name;
+                    this.pre_stu_dep = ((Modeller.tasgeel_modeller)student_array[0]).department_name;
+                    this.pre_stu_col = ((Modeller.tasgeel_modeller)student_array[0]).college_name;
 
                     // studen_data
-                    this.brn = ((Modeller.tasgeel_modeller)artt[0]).branch;
-                    this.stu_stype = ((Modeller.tasgeel_modeller)artt[0]).study_type;
-                    this.gender = ((Modeller.tasgeel_modeller)artt[0]).gender;
-                    this.city = ((Modeller.tasgeel_modeller)artt[0]).city;
+                    this.brn = ((Modeller.tasgeel_modeller)student_array[0]).branch;
+                    this.stu_stype = ((Modeller.tasgeel_modeller)student_array[0]).study_type;
+                    this.gender = ((Modeller.tasgeel_modeller)student_array[0]).gender;
+                    this.city = ((Modeller.tasgeel_modeller)student_array[0]).city;
 
                     // Must run after brn, channel_name, pre_stu_col, pre_stu_dep, stu_stype, gender
                     // and city are set above, because it preselects from them. Each is read with
@@ -388,44 +388,44 @@ namespace OBDAREN
                     text_fullname.Text = text;
                     Text = WindowTitle + " - " + text + " (" + txt + ")";
                     changes.Reset();
-                    text_exam_no.Text = ((Modeller.tasgeel_modeller)artt[0]).exam_no;
-                    text_phone.Text = ((Modeller.tasgeel_modeller)artt[0]).phone;
-                    textBox_mother_name.Text = ((Modeller.tasgeel_modeller)artt[0]).mother_name;
-                    textBox_address.Text = ((Modeller.tasgeel_modeller)artt[0]).address;
+                    text_exam_no.Text = ((Modeller.tasgeel_modeller)student_array[0]).exam_no;
+                    text_phone.Text = ((Modeller.tasgeel_modeller)student_array[0]).phone;
+                    textBox_mother_name.Text = ((Modeller.tasgeel_modeller)student_array[0]).mother_name;
+                    textBox_address.Text = ((Modeller.tasgeel_modeller)student_array[0]).address;
                     // An empty nationality is shown as a fixed default, so saving writes that
                     // default back.
-                    if (((Modeller.tasgeel_modeller)artt[0]).nationality == "")
+                    if (((Modeller.tasgeel_modeller)student_array[0]).nationality == "")
                     {
                         textBox_nationality.Text = "عراقية";
                     }
                     else
                     {
-                        textBox_nationality.Text = ((Modeller.tasgeel_modeller)artt[0]).nationality;
+                        textBox_nationality.Text = ((Modeller.tasgeel_modeller)student_array[0]).nationality;
                     }
-                    text_dob.Text = ((Modeller.tasgeel_modeller)artt[0]).dob;
-                    SetGradYear(((Modeller.tasgeel_modeller)artt[0]).school_gra_year);
-                    textBox_average.Text = ((Modeller.tasgeel_modeller)artt[0]).school_average;
+                    text_dob.Text = ((Modeller.tasgeel_modeller)student_array[0]).dob;
+                    SetGradYear(((Modeller.tasgeel_modeller)student_array[0]).school_gra_year);
+                    textBox_average.Text = ((Modeller.tasgeel_modeller)student_array[0]).school_average;
                     // Empty failing years is shown as "0".
-                    if (((Modeller.tasgeel_modeller)artt[0]).no_failing_years == "")
+                    if (((Modeller.tasgeel_modeller)student_array[0]).no_failing_years == "")
                     {
                         this.textBox_fail_no.Text = "0";
                     }
                     else
                     {
-                        this.textBox_fail_no.Text = ((Modeller.tasgeel_modeller)artt[0]).no_failing_years;
+                        this.textBox_fail_no.Text = ((Modeller.tasgeel_modeller)student_array[0]).no_failing_years;
                     }
                     // ! note, when recall old data, the admission year is re-inserted instead of fetched from database 
                     textBox_acceptance_year.Text = AppConfig.AdmissionYear.ToString();
 
-                    this.textBox_form_number.Text = ((Modeller.tasgeel_modeller)artt[0]).form_number;
-                    this.richTextBox_notes.Text = ((Modeller.tasgeel_modeller)artt[0]).notes;
+                    this.textBox_form_number.Text = ((Modeller.tasgeel_modeller)student_array[0]).form_number;
+                    this.richTextBox_notes.Text = ((Modeller.tasgeel_modeller)student_array[0]).notes;
                     // Only the value "1" counts as activated. Anything else, including empty,
                     // triggers the warning and the red label below.
-                    if (((Modeller.tasgeel_modeller)artt[0]).activation != "1")
+                    if (((Modeller.tasgeel_modeller)student_array[0]).activation != "1")
                     {
                         MessageDialog.Show("انتبه  : الطالب غير مفعل");
                     }
-                    if (((Modeller.tasgeel_modeller)artt[0]).activation == "1")
+                    if (((Modeller.tasgeel_modeller)student_array[0]).activation == "1")
                     {
                         lab_activcation_status.Visible = true;
                         lab_activcation_status.BackColor = Color.Green;
@@ -441,7 +441,7 @@ namespace OBDAREN
                     }
                     // As with activation, only "1" counts as matching. Every other value shows the
                     // red status.
-                    if (((Modeller.tasgeel_modeller)artt[0]).checked_status == "1")
+                    if (((Modeller.tasgeel_modeller)student_array[0]).checked_status == "1")
                     {
                         lab_checking_status.Visible = true;
                         lab_checking_status.BackColor = Color.Green;
