@@ -163,8 +163,8 @@ namespace OBDAREN
             pageHeader.Controls.Add(activationChip);
             pageHeader.Controls.Add(checkingChip);
 
-            // The original label controls the form code writes (Text, BackColor,
-            // Visible) are kept, parked off screen, so that code is untouched.
+            // The label controls the form code writes (Text, BackColor, Visible)
+            // are kept, parked off screen, and the chips mirror them.
             var host = new Panel { Size = new Size(1, 1), Location = new Point(-10, -10) };
             // The 1x1 host at (-10, -10) keeps the labels in the control tree, so their property
             // changes still raise events, while nothing of them shows.
