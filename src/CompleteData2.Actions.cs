@@ -203,9 +203,9 @@ namespace OBDAREN
         }
         private void text_search_KeyDown_1(object sender, KeyEventArgs e)
         {
-            // Key value 13 is Enter. Stale error markers from the previous record are hidden
-            // before the new record loads.
-            if (e.KeyValue==13)
+            // Stale error markers from the previous record are hidden before the new record
+            // loads.
+            if (e.KeyValue==(int)Keys.Enter)
             {
                 error_name.Visible = false;
                 error_dep.Visible = false;
@@ -296,7 +296,7 @@ namespace OBDAREN
             student_id = "";
             student_to_check = "";
             brn = "";
-            channel_id = "";
+            channel_name = "";
             pre_stu_col = "";
             pre_stu_dep = "";
             stu_stype = "";
@@ -305,7 +305,7 @@ namespace OBDAREN
             //
             //  arrays
             //
-            artt.Clear();
+            student_array.Clear();
             channel_array.Clear();
             college_array.Clear();
             ActiveGate.Clear();
@@ -321,7 +321,7 @@ namespace OBDAREN
             // Student numbers must be exactly 8 characters long and be the number get_data loaded
             // the form for; one typed afterwards without Enter, or one that no search found, is
             // not. Anything else stops before any data is prepared or sent.
-            if (text_search.Text.Length != 8 || artt.Count == 0 || text_search.Text != student_id)
+            if (text_search.Text.Length != 8 || student_array.Count == 0 || text_search.Text != student_id)
             {
                 MessageDialog.Show("رقم الطالب غير صحيح يرجى ادخال الرقم الصحيح");
                 return;
@@ -367,7 +367,7 @@ namespace OBDAREN
                 if (result == DialogResult.Yes)
                 {
                     update_result = PrepareDataToUpdate();
-                    if (update_result == 1)  //  Update Locally Only
+                    if (update_result == 1)  //  Update Portal Only
                     {
                         MessageDialog.Show("تم تحديث معلومات الطالب في سيرفر التسجيل فقط");
                         ClearAllFields();
@@ -401,7 +401,7 @@ namespace OBDAREN
                 if (result == DialogResult.Yes)
                 {
                     update_result = PrepareDataToUpdate();
-                    if (update_result == 1)  //  Update Locally Only
+                    if (update_result == 1)  //  Update Portal Only
                     {
                         MessageDialog.Show("تم تحديث معلومات الطالب في سيرفر التسجيل فقط");
                         ClearAllFields();
