@@ -117,10 +117,7 @@ namespace OBDAREN {
       if (!Open(printer, out handle)) return info;
       try {
         info.Found = true;
-        uint status, attributes;
-        ReadStatus(handle, out status, out attributes);
-        info.Status = status;
-        info.Attributes = attributes;
+        ReadStatus(handle, out info.Status, out info.Attributes);
       } finally { ClosePrinter(handle); }
       return info;
     }
