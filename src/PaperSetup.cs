@@ -169,14 +169,14 @@ namespace OBDAREN
             int bottom = (int)Math.Round(Bottom * unit);
 
             // الهوامش لا تأكل الورقة كلها، ولا تبقى عرضاً ضئيلاً للطباعة
-            int overlimit = paper * 2 / 3;
+            int limit = paper * 2 / 3;
             // Side margins together are limited to two thirds of the paper, keeping their ratio.
             // Example: paper 720 with left 400 and right 200 gives a limit of 480, so left becomes
             // 320 and right 160.
-            if (left + right > overlimit)
+            if (left + right > limit)
             {
-                left = left * overlimit / (left + right);
-                right = overlimit - left;
+                left = left * limit / (left + right);
+                right = limit - left;
             }
 
             // Content size comes from the saved original design, not the current report, so
