@@ -86,28 +86,28 @@ namespace OBDAREN
 			// Emptied on every click, so a retry after a failed save passes only the user now
 			// being added.
 			this.new_user.Clear();
-			string text = this.fullname.Text;
-			string text2 = this.user_nametextBox.Text;
+			string full_name = this.fullname.Text;
+			string user_name = this.user_nametextBox.Text;
 			// Items are anonymous objects, so Value is read through dynamic and turned into its
 			// number as text, such as "3". With no selection it becomes "", which the empty-field
 			// check below catches.
 			string persmission = this.persmission_drop.SelectedItem == null ? "" : (string)((dynamic)this.persmission_drop.SelectedItem).Value.ToString();
-			string text3 = this.new_password.Text;
-			string text4 = this.re_password.Text;
+			string password = this.new_password.Text;
+			string confirm_password = this.re_password.Text;
 			// Checks run in order: empty fields, then length (more than five, so at least six
 			// characters), then match. Each click shows only one warning.
-			if (text == "" || text2 == "" || persmission == "" || text3 == "" || text4 == "")
+			if (full_name == "" || user_name == "" || persmission == "" || password == "" || confirm_password == "")
 			{
 				Toast.Warning("يجب ملئ كافة الحقول");
 			}
-			else if (text3.Length > 5)
+			else if (password.Length > 5)
 			{
-				if (text3 == text4)
+				if (password == confirm_password)
 				{
 					Modeller.User_Modeller user_Modeller = new Modeller.User_Modeller();
-					user_Modeller.name = text;
-					user_Modeller.email = text2;
-					user_Modeller.password = text3;
+					user_Modeller.name = full_name;
+					user_Modeller.email = user_name;
+					user_Modeller.password = password;
 					user_Modeller.persmission = persmission;
 					this.new_user.Add(user_Modeller);
 					if (user_Modeller.addtodb(this.new_user))
