@@ -91,7 +91,7 @@ namespace OBDAREN
 			// Items are anonymous objects, so Value is read through dynamic and turned into its
 			// number as text, such as "3". With no selection it becomes "", which the empty-field
 			// check below catches.
-			string persmission = this.persmission_drop.SelectedItem == null ? "" : (string)((dynamic)this.persmission_drop.SelectedItem).Value.ToString();
+			string persmission = this.persmission_drop.SelectedItem == null ? "" : ((dynamic)this.persmission_drop.SelectedItem).Value.ToString();
 			string password = this.new_password.Text;
 			string confirm_password = this.re_password.Text;
 			// Checks run in order: empty fields, then length (more than five, so at least six
