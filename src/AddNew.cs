@@ -349,10 +349,10 @@ namespace OBDAREN
             {
                 return;
             }
-            var dep_column = (combo_dep.SelectedItem as dynamic).Value.ToString();
+            var dep_id = (combo_dep.SelectedItem as dynamic).Value.ToString();
 
             // Department ids 13 and 14 get only study type 1. All others get types 1 and 2.
-            if (dep_column == "13" || dep_column == "14")
+            if (dep_id == "13" || dep_id == "14")
             {
                 combo_study_type.Items.Add(new { Text = "صباحي", Value = 1 });
             }
@@ -520,12 +520,12 @@ namespace OBDAREN
         {
             seccuess_label.Visible = false;
             combo_dep.Items.Clear();
-            var college_col_name = (college_combo.SelectedItem as dynamic).Value.ToString();
+            var col_id = (college_combo.SelectedItem as dynamic).Value.ToString();
             for (int i = 0; i < dep_array.Count; i++)
             {
                 // Departments are matched to the chosen college by comparing col_dep_id with the
                 // college id as strings.
-                if (((dep_modeller)dep_array[i]).col_dep_id == college_col_name)
+                if (((dep_modeller)dep_array[i]).col_dep_id == col_id)
                 {
                     combo_dep.Items.Add(new { Text = ((dep_modeller)dep_array[i]).dep_name, Value = ((dep_modeller)dep_array[i]).id });
                 }
