@@ -310,23 +310,23 @@ namespace OBDAREN
 
                 if (senderGrid.Columns[e.ColumnIndex] is DataGridViewButtonColumn && e.RowIndex >= 0 && e.ColumnIndex == 15)
                 {
-                    string spd = dataGridView1.CurrentRow.Cells[0].Value.ToString();
-                    string spd_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
+                    string s_id = dataGridView1.CurrentRow.Cells[0].Value.ToString();
+                    string std_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
                     string std_name = dataGridView1.CurrentRow.Cells[3].Value.ToString();
                     string std_student_id = dataGridView1.CurrentRow.Cells[2].Value.ToString();
                     string std_college = dataGridView1.CurrentRow.Cells[4].Value.ToString();
                     string std_major = dataGridView1.CurrentRow.Cells[5].Value.ToString();
                     string std_gender = dataGridView1.CurrentRow.Cells[6].Value.ToString();
-                    string std_stage = dataGridView1.CurrentRow.Cells[7].Value.ToString();
-                    string std_study_type = dataGridView1.CurrentRow.Cells[8].Value.ToString();
-                    string std_exam_no = dataGridView1.CurrentRow.Cells[9].Value.ToString();
-                    string std_branch = dataGridView1.CurrentRow.Cells[10].Value.ToString();
-                    string std_phone = dataGridView1.CurrentRow.Cells[11].Value.ToString();
-                    string std_activation_code = dataGridView1.CurrentRow.Cells[12].Value.ToString();
+                    string std_study_type = dataGridView1.CurrentRow.Cells[7].Value.ToString();
+                    string std_exam_no = dataGridView1.CurrentRow.Cells[8].Value.ToString();
+                    string std_branch = dataGridView1.CurrentRow.Cells[9].Value.ToString();
+                    string std_phone = dataGridView1.CurrentRow.Cells[10].Value.ToString();
+                    string std_activation_code = dataGridView1.CurrentRow.Cells[11].Value.ToString();
+                    string std_id_card = dataGridView1.CurrentRow.Cells[12].Value.ToString();
                   
 
 
-                    StudentsDetails st_det = new StudentsDetails(std_student_id, spd, std_name, std_college, std_major, std_stage, std_study_type, std_exam_no, std_branch, spd_channel, user_id, user_permission, std_gender, "college", std_phone);
+                    StudentsDetails st_det = new StudentsDetails(std_student_id, s_id, std_name, std_college, std_major, std_study_type, std_exam_no, std_branch, std_phone, std_channel, user_id, user_permission, std_gender, "college", std_activation_code);
                     st_det.Show();
                 }
 
@@ -370,23 +370,23 @@ namespace OBDAREN
 
                 if (senderGrid.Columns[e.ColumnIndex] is DataGridViewButtonColumn && e.RowIndex >= 0 && e.ColumnIndex == 15)
                 {
-                    string spd = dataGridView1.CurrentRow.Cells[0].Value.ToString();
-                    string spd_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
+                    string s_id = dataGridView1.CurrentRow.Cells[0].Value.ToString();
+                    string std_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
                     string std_name = dataGridView1.CurrentRow.Cells[3].Value.ToString();
                     string std_student_id = dataGridView1.CurrentRow.Cells[2].Value.ToString();
                     string std_college = dataGridView1.CurrentRow.Cells[4].Value.ToString();
                     string std_major = dataGridView1.CurrentRow.Cells[5].Value.ToString();
                     string std_gender = dataGridView1.CurrentRow.Cells[6].Value.ToString();
-                    string std_stage = dataGridView1.CurrentRow.Cells[7].Value.ToString();
-                    string std_study_type = dataGridView1.CurrentRow.Cells[8].Value.ToString();
-                    string std_exam_no = dataGridView1.CurrentRow.Cells[9].Value.ToString();
-                    string std_branch = dataGridView1.CurrentRow.Cells[10].Value.ToString();
-                    string std_phone = dataGridView1.CurrentRow.Cells[11].Value.ToString();
-                    string std_activation_code = dataGridView1.CurrentRow.Cells[12].Value.ToString();
+                    string std_study_type = dataGridView1.CurrentRow.Cells[7].Value.ToString();
+                    string std_exam_no = dataGridView1.CurrentRow.Cells[8].Value.ToString();
+                    string std_branch = dataGridView1.CurrentRow.Cells[9].Value.ToString();
+                    string std_phone = dataGridView1.CurrentRow.Cells[10].Value.ToString();
+                    string std_activation_code = dataGridView1.CurrentRow.Cells[11].Value.ToString();
+                    string std_id_card = dataGridView1.CurrentRow.Cells[12].Value.ToString();
                   
 
 
-                    StudentsDetails st_det = new StudentsDetails(std_student_id, spd, std_name, std_college, std_major, std_stage, std_study_type, std_exam_no, std_branch, spd_channel, user_id, user_permission, std_gender, "college", std_phone);
+                    StudentsDetails st_det = new StudentsDetails(std_student_id, s_id, std_name, std_college, std_major, std_study_type, std_exam_no, std_branch, std_phone, std_channel, user_id, user_permission, std_gender, "college", std_activation_code);
                     st_det.Show();
                 }
             }
@@ -394,45 +394,45 @@ namespace OBDAREN
             {
                 if (senderGrid.Columns[e.ColumnIndex] is DataGridViewButtonColumn && e.RowIndex >= 0 && e.ColumnIndex == 15)
                 {
-                    string spd = dataGridView1.CurrentRow.Cells[0].Value.ToString();
-                    string spd_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
+                    string s_id = dataGridView1.CurrentRow.Cells[0].Value.ToString();
+                    string std_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
                     string std_name = dataGridView1.CurrentRow.Cells[3].Value.ToString();
                     string std_student_id = dataGridView1.CurrentRow.Cells[2].Value.ToString();
                     string std_college = dataGridView1.CurrentRow.Cells[4].Value.ToString();
                     string std_major = dataGridView1.CurrentRow.Cells[5].Value.ToString();
                     string std_gender = dataGridView1.CurrentRow.Cells[6].Value.ToString();
-                    string std_stage = dataGridView1.CurrentRow.Cells[7].Value.ToString();
-                    string std_study_type = dataGridView1.CurrentRow.Cells[8].Value.ToString();
-                    string std_exam_no = dataGridView1.CurrentRow.Cells[9].Value.ToString();
-                    string std_branch = dataGridView1.CurrentRow.Cells[10].Value.ToString();
-                    string std_phone = dataGridView1.CurrentRow.Cells[11].Value.ToString();
-                    string std_activation_code = dataGridView1.CurrentRow.Cells[12].Value.ToString();
+                    string std_study_type = dataGridView1.CurrentRow.Cells[7].Value.ToString();
+                    string std_exam_no = dataGridView1.CurrentRow.Cells[8].Value.ToString();
+                    string std_branch = dataGridView1.CurrentRow.Cells[9].Value.ToString();
+                    string std_phone = dataGridView1.CurrentRow.Cells[10].Value.ToString();
+                    string std_activation_code = dataGridView1.CurrentRow.Cells[11].Value.ToString();
+                    string std_id_card = dataGridView1.CurrentRow.Cells[12].Value.ToString();
                   
 
 
-                    StudentsDetails st_det = new StudentsDetails(std_student_id, spd, std_name, std_college, std_major, std_stage, std_study_type, std_exam_no, std_branch, spd_channel, user_id, user_permission, std_gender, "college", std_phone);
+                    StudentsDetails st_det = new StudentsDetails(std_student_id, s_id, std_name, std_college, std_major, std_study_type, std_exam_no, std_branch, std_phone, std_channel, user_id, user_permission, std_gender, "college", std_activation_code);
                     st_det.Show();
                 }
 
 
                 if (senderGrid.Columns[e.ColumnIndex] is DataGridViewButtonColumn && e.RowIndex >= 0 && e.ColumnIndex == 16)
                 {
-                    string spd = dataGridView1.CurrentRow.Cells[0].Value.ToString();
-                    string spd_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
+                    string s_id = dataGridView1.CurrentRow.Cells[0].Value.ToString();
+                    string std_channel = dataGridView1.CurrentRow.Cells[1].Value.ToString();
                     string std_name = dataGridView1.CurrentRow.Cells[3].Value.ToString();
                     string std_student_id = dataGridView1.CurrentRow.Cells[2].Value.ToString();
                     string std_college = dataGridView1.CurrentRow.Cells[4].Value.ToString();
                     string std_major = dataGridView1.CurrentRow.Cells[5].Value.ToString();
                     string std_gender = dataGridView1.CurrentRow.Cells[6].Value.ToString();
-                    string std_stage = dataGridView1.CurrentRow.Cells[7].Value.ToString();
-                    string std_study_type = dataGridView1.CurrentRow.Cells[8].Value.ToString();
-                    string std_exam_no = dataGridView1.CurrentRow.Cells[9].Value.ToString();
-                    string std_branch = dataGridView1.CurrentRow.Cells[10].Value.ToString();
-                    string std_phone = dataGridView1.CurrentRow.Cells[11].Value.ToString();
-                    string std_activation_code = dataGridView1.CurrentRow.Cells[12].Value.ToString();
+                    string std_study_type = dataGridView1.CurrentRow.Cells[7].Value.ToString();
+                    string std_exam_no = dataGridView1.CurrentRow.Cells[8].Value.ToString();
+                    string std_branch = dataGridView1.CurrentRow.Cells[9].Value.ToString();
+                    string std_phone = dataGridView1.CurrentRow.Cells[10].Value.ToString();
+                    string std_activation_code = dataGridView1.CurrentRow.Cells[11].Value.ToString();
+                    string std_id_card = dataGridView1.CurrentRow.Cells[12].Value.ToString();
                   
 
-                    UpdateStudentInfo st_det = new UpdateStudentInfo(std_student_id, spd, std_name, std_college, std_major, std_stage, std_study_type, std_exam_no, std_branch, spd_channel, user_id, user_permission, std_gender, std_phone, std_activation_code);
+                    UpdateStudentInfo st_det = new UpdateStudentInfo(std_student_id, s_id, std_name, std_college, std_major, std_study_type, std_exam_no, std_branch, std_phone, std_channel, user_id, user_permission, std_gender, std_activation_code, std_id_card);
                     st_det.Show();
                 }
 
