@@ -491,7 +491,7 @@ namespace OBDAREN
                 {
                     string s_id = dataGridView1.CurrentRow.Cells[0].Value.ToString();
                     string student_id = dataGridView1.CurrentRow.Cells[2].Value.ToString();
-                    ArrayList id = new ArrayList();
+                    ArrayList student_info = new ArrayList();
                     FullChecking fc = new FullChecking();
 
                     // "0" skips the seat check entirely and records the extension directly.
@@ -527,7 +527,7 @@ namespace OBDAREN
                     }
                     else
                     {
-                        id = fc.get_student_info(student_id);
+                        student_info = fc.get_student_info(student_id);
 
                         int iscomplete = 0;
                         // The seat-check method is read from the setting table on every extension.
@@ -537,11 +537,11 @@ namespace OBDAREN
                         if (meth == "added_paid")
                         {
 
-                            iscomplete = fc.add_upon_payment(id);
+                            iscomplete = fc.add_upon_payment(student_info);
                         }
                         else if (meth == "added_activate")
                         {
-                            iscomplete = fc.add_upon_activication(id);
+                            iscomplete = fc.add_upon_activication(student_info);
                         }
                         // 1 means all seats are taken, so nothing is inserted or printed.
                         if (iscomplete == 1)
