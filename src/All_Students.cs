@@ -259,7 +259,7 @@ namespace OBDAREN
                 dataGridView1.Rows.Clear();
                 all_students = found;
             }
-            catch (Exception mm )
+            catch (Exception)
             {
                 MessageDialog.Show("هناك مشكلة في الاتصال مع السيرفر");
                 
