@@ -16,13 +16,13 @@ namespace OBDAREN
     {
         public string seats_id;
 
-        public string chan_id;
+        public string channel_name;
 
-        public string dep_id;
+        public string dep_name;
 
-        public string study_id;
+        public string study_type;
 
-        public string bran_id;
+        public string branch_name;
 
         public string seats_no;
 
@@ -66,15 +66,15 @@ namespace OBDAREN
         /// The channel, department and branch arguments carry display names, not ids. Load selects
         /// combo items by comparing them with these names.
         /// </summary>
-        public update_seats_no(string seats_id, string chan_id, string dep_id, string study_id, string bran_id, string seats_no)
+        public update_seats_no(string seats_id, string channel_name, string dep_name, string study_type, string branch_name, string seats_no)
         {
             this.InitializeComponent();
             Theme.Apply(this);
             this.seats_id = seats_id;
-            this.chan_id = chan_id;
-            this.dep_id = dep_id;
-            this.study_id = study_id;
-            this.bran_id = bran_id;
+            this.channel_name = channel_name;
+            this.dep_name = dep_name;
+            this.study_type = study_type;
+            this.branch_name = branch_name;
             this.seats_no = seats_no;
         }
 
@@ -117,13 +117,13 @@ namespace OBDAREN
                 Text = "مسائي",
                 Value = 2
             });
-            // study_id is compared with the two item texts. Any other value leaves no study type
+            // study_type is compared with the two item texts. Any other value leaves no study type
             // selected.
-            if (study_id.Equals("صباحي"))
+            if (study_type.Equals("صباحي"))
             {
                 combo_study_type.SelectedIndex = 0;
             }
-            else if (study_id.Equals("مسائي"))
+            else if (study_type.Equals("مسائي"))
             {
                 combo_study_type.SelectedIndex = 1;
             }
@@ -142,7 +142,7 @@ namespace OBDAREN
                     Text = ((branch_modeller)branches_array[i]).branch_name,
                     Value = ((branch_modeller)branches_array[i]).id
                 });
-                if (((branch_modeller)branches_array[i]).branch_name.Equals(bran_id))
+                if (((branch_modeller)branches_array[i]).branch_name.Equals(branch_name))
                 {
                     combo_branch.SelectedIndex = i;
                 }
@@ -155,7 +155,7 @@ namespace OBDAREN
                     Text = ((branch_modeller)channel_array[j]).channel_name,
                     Value = ((branch_modeller)channel_array[j]).id
                 });
-                if (((branch_modeller)channel_array[j]).channel_name.Equals(chan_id))
+                if (((branch_modeller)channel_array[j]).channel_name.Equals(channel_name))
                 {
                     combo_channel.SelectedIndex = j;
                 }
@@ -167,7 +167,7 @@ namespace OBDAREN
                     Text = ((dep_modeller)dep_array[k]).dep_name,
                     Value = ((dep_modeller)dep_array[k]).id
                 });
-                if (((dep_modeller)dep_array[k]).dep_name.Equals(dep_id))
+                if (((dep_modeller)dep_array[k]).dep_name.Equals(dep_name))
                 {
                     combo_dep.SelectedIndex = k;
                 }
