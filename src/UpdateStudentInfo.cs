@@ -26,7 +26,7 @@ namespace OBDAREN
         private string ex_no;
         private string brn;
         private string pho;
-        private string channel_id;
+        private string channel_name;
         private string permission = "";
         private string gender;
         private string activation_code, real_student_id;
@@ -44,7 +44,7 @@ namespace OBDAREN
         /// name. The activated-student rule in the save handlers compares them against the new
         /// selection.
         /// </summary>
-        public UpdateStudentInfo(string real_student_id ,string stu_id, string stu_nm, string pre_stu_college, string pre_stu_dep, string stu_stype, string ex_no, string brn, string pho, string channel_id, string user_id, string permission ,string gender, string activation_code,string id_card)
+        public UpdateStudentInfo(string real_student_id ,string stu_id, string stu_nm, string pre_stu_college, string pre_stu_dep, string stu_stype, string ex_no, string brn, string pho, string channel_name, string user_id, string permission ,string gender, string activation_code,string id_card)
         {
             InitializeComponent();
 
@@ -77,7 +77,7 @@ namespace OBDAREN
             this.brn = brn;
             this.pho = pho;
             this.real_student_id = real_student_id;
-            this.channel_id = channel_id;
+            this.channel_name = channel_name;
 
             text_fullname.Text = stu_nm;
             text_activation_code.Text = activation_code;
@@ -142,11 +142,9 @@ namespace OBDAREN
                     // the restriction and seat checks below.
                     if ((seats_.checkifactivated(stu_id) == "1")) //if activated
                     {
-                        // These compare display texts, not ids. The channel_id field holds a
-                        // channel name, as the match in the Load handler shows. The college is not
-                        // part of this comparison, so a college change alone still counts as
-                        // unchanged.
-                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_id))
+                        // These compare display texts, not ids. The college is not part of this
+                        // comparison, so a college change alone still counts as unchanged.
+                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_name))
                         {
                             if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
                             {
@@ -327,8 +325,8 @@ namespace OBDAREN
             for (int i = 0; i < channel_array.Count; i++)
             {
                 combo_channel.Items.Add(new { Text = ((Modeller.branch_modeller)channel_array[i]).channel_name, Value = ((Modeller.branch_modeller)channel_array[i]).id });
-                // channel_id is matched against channel_name, not against the channel id.
-                if (channel_id.Equals((((Modeller.branch_modeller)channel_array[i]).channel_name)))
+                // The channel is matched by its name, not by its id.
+                if (channel_name.Equals((((Modeller.branch_modeller)channel_array[i]).channel_name)))
                 {
                     combo_channel.SelectedIndex = i;
 
@@ -584,7 +582,7 @@ namespace OBDAREN
                     int c = 0;
                     if ((seats_.checkifactivated(stu_id) == "1")) //if activated
                     {
-                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_id))
+                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_name))
                         {
                             if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
                             {
