@@ -118,7 +118,7 @@ namespace OBDAREN
                     string branch = ((dynamic)combo_branch.SelectedItem).Text.ToString();
                     string branch_id = ((dynamic)combo_branch.SelectedItem).Value.ToString();
                     string channel = ((dynamic)combo_channel.SelectedItem).Text.ToString();
-                    string channel_iddd = ((dynamic)combo_channel.SelectedItem).Value.ToString();
+                    string channel_id = ((dynamic)combo_channel.SelectedItem).Value.ToString();
                     string gender = ((dynamic)gender_comboBox.SelectedItem).Text.ToString();
                     string activation_code = text_activation_code.Text;
                     string id_card_ = id_card_text.Text;
@@ -130,7 +130,7 @@ namespace OBDAREN
                     temp_seats.department_id = department_id;
                     temp_seats.study_type = studytypeid;
                     temp_seats.branch_id = branch_id;
-                    temp_seats.channel_id = channel_iddd;
+                    temp_seats.channel_id = channel_id;
                     check_seats.Add(temp_seats);
                     Modeller.FullChecking seats_ = new Modeller.FullChecking();
 
@@ -146,7 +146,7 @@ namespace OBDAREN
                         // comparison, so a college change alone still counts as unchanged.
                         if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_name))
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -164,7 +164,7 @@ namespace OBDAREN
                             // below.
                             if (permission == "4")
                             {
-                                if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                                if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
@@ -187,7 +187,7 @@ namespace OBDAREN
                         // free seats for the new department, study type, branch and channel.
                         if (seats_.is_restricted() == "0")
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -226,7 +226,7 @@ namespace OBDAREN
                                 {
                                     MessageDialog.Show("لا يمكن تعديل معلومات الطالب في الاختيارت الجديدة كونها ممتلئة");
                                 }
-                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
@@ -567,7 +567,7 @@ namespace OBDAREN
                     string branch = ((dynamic)combo_branch.SelectedItem).Text.ToString();
                     string branch_id = ((dynamic)combo_branch.SelectedItem).Value.ToString();
                     string channel = ((dynamic)combo_channel.SelectedItem).Text.ToString();
-                    string channel_iddd = ((dynamic)combo_channel.SelectedItem).Value.ToString();
+                    string channel_id = ((dynamic)combo_channel.SelectedItem).Value.ToString();
                     string gender = ((dynamic)gender_comboBox.SelectedItem).Text.ToString();
                     string activation_code =  text_activation_code.Text;
                     
@@ -576,7 +576,7 @@ namespace OBDAREN
                     temp_seats.department_id = department_id;
                     temp_seats.study_type = studytypeid;
                     temp_seats.branch_id = branch_id;
-                    temp_seats.channel_id = channel_iddd;
+                    temp_seats.channel_id = channel_id;
                     check_seats.Add(temp_seats);
                     Modeller.FullChecking seats_ = new Modeller.FullChecking();
                     int c = 0;
@@ -584,7 +584,7 @@ namespace OBDAREN
                     {
                         if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_name))
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -613,7 +613,7 @@ namespace OBDAREN
                     {
                         if (seats_.is_restricted() == "0")
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -648,7 +648,7 @@ namespace OBDAREN
                                 {
                                     MessageDialog.Show("لا يمكن تعديل معلومات الطالب في الاختيارت الجديدة كونها ممتلئة");
                                 }
-                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
+                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
