@@ -121,7 +121,6 @@ namespace OBDAREN
                     string channel_id = ((dynamic)combo_channel.SelectedItem).Value.ToString();
                     string gender = ((dynamic)gender_comboBox.SelectedItem).Text.ToString();
                     string activation_code = text_activation_code.Text;
-                    string id_card_ = id_card_text.Text;
 
 
                     ArrayList check_seats = new ArrayList();
@@ -146,7 +145,7 @@ namespace OBDAREN
                         // comparison, so a college change alone still counts as unchanged.
                         if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_name))
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -164,7 +163,7 @@ namespace OBDAREN
                             // below.
                             if (permission == "4")
                             {
-                                if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                                if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
@@ -187,7 +186,7 @@ namespace OBDAREN
                         // free seats for the new department, study type, branch and channel.
                         if (seats_.is_restricted() == "0")
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -226,7 +225,7 @@ namespace OBDAREN
                                 {
                                     MessageDialog.Show("لا يمكن تعديل معلومات الطالب في الاختيارت الجديدة كونها ممتلئة");
                                 }
-                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
