@@ -427,9 +427,8 @@ namespace OBDAREN
         private void combo_dep_SelectedIndexChanged(object sender, EventArgs e)
         {
             combo_study_type.Items.Clear();
-            var id = ((dynamic)combo_dep.SelectedItem).Value;
-            string id_temp = id.ToString();
-            if (id_temp == "13" || id_temp == "14")
+            string dep_id = ((dynamic)combo_dep.SelectedItem).Value.ToString();
+            if (dep_id == "13" || dep_id == "14")
             {
                 combo_study_type.Items.Add(new { Text = "صباحي", Value = 1 });
             }
