@@ -654,7 +654,6 @@ namespace OBDAREN
                                     text_phone.Text = "";
                                     combo_study_type.Items.Clear();
                                     current_students.Clear();
-                                    Modeller.students_modeller temp = new Modeller.students_modeller();
                                     int new_student_id = Int32.Parse(stu_id);
                                     print_rec(new_student_id);
 
