@@ -94,16 +94,16 @@ namespace OBDAREN
 			students_modeller smm = new students_modeller();
 			try
 			{
-                ArrayList arrayList;
+                ArrayList found;
 				this.loadRequest++;
 				int request = this.loadRequest;
-                arrayList = await Background.Run(() => smm.monsahebeen());
+                found = await Background.Run(() => smm.monsahebeen());
 				if (request != this.loadRequest || this.IsDisposed)
 				{
 					return;
 				}
                 this.dataGridView1.Rows.Clear();
-				this.all_students = arrayList;
+				this.all_students = found;
 			}
 			catch (Exception)
 			{
@@ -145,16 +145,16 @@ namespace OBDAREN
 			students_modeller smm = new students_modeller();
 			try
 			{
-                ArrayList arrayList;
+                ArrayList found;
 				this.loadRequest++;
 				int request = this.loadRequest;
-                arrayList = await Background.Run(() => smm.insehab_live_search(keyword));
+                found = await Background.Run(() => smm.insehab_live_search(keyword));
 				if (request != this.loadRequest || this.IsDisposed)
 				{
 					return;
 				}
                 this.dataGridView1.Rows.Clear();
-				this.all_students = arrayList;
+				this.all_students = found;
 			}
 			catch (Exception)
 			{
