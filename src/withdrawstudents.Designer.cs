@@ -198,26 +198,26 @@ namespace OBDAREN
 			{
 				return;
 			}
-			string text = this.dataGridView1.CurrentRow.Cells[0].Value.ToString();
-			string text2 = this.dataGridView1.CurrentRow.Cells[2].Value.ToString();
-			DialogResult dialogResult = MessageDialog.Show("هل انت متاكد من الغاء انسحاب الطالب : " + text2, "!!! انتباه", MessageBoxButtons.YesNo);
+			string s_id = this.dataGridView1.CurrentRow.Cells[0].Value.ToString();
+			string name = this.dataGridView1.CurrentRow.Cells[2].Value.ToString();
+			DialogResult dialogResult = MessageDialog.Show("هل انت متاكد من الغاء انسحاب الطالب : " + name, "!!! انتباه", MessageBoxButtons.YesNo);
 			if (dialogResult == DialogResult.Yes)
 			{
 				this.vip_arraylist.Clear();
 				msg msg = new msg();
 				msg.ShowDialog();
-				string text3 = msg.TextBox1.Text;
-				if (text3 != "")
+				string password = msg.TextBox1.Text;
+				if (password != "")
 				{
 					vip_modeller vip_modeller = new vip_modeller();
-					this.vip_arraylist = vip_modeller.get_vip_user(text3);
+					this.vip_arraylist = vip_modeller.get_vip_user(password);
 					if (this.vip_arraylist.Count > 0)
 					{
-						if (text3 == ((vip_modeller)this.vip_arraylist[0]).password)
+						if (password == ((vip_modeller)this.vip_arraylist[0]).password)
 						{
 							int num = 0;
 							students_modeller students_modeller = new students_modeller();
-							num = students_modeller.remove_insehab_student(text, 0, this.user_id);
+							num = students_modeller.remove_insehab_student(s_id, 0, this.user_id);
 							if (num == 0)
 							{
 								MessageDialog.Show("حدث خطا يرجى الاتصال بتكنولوجيا المعلومات");
