@@ -26,7 +26,7 @@ namespace OBDAREN
         private string ex_no;
         private string brn;
         private string pho;
-        private string channel_id;
+        private string channel_name;
         private string permission = "";
         private string gender;
         private string activation_code, real_student_id;
@@ -44,7 +44,7 @@ namespace OBDAREN
         /// name. The activated-student rule in the save handlers compares them against the new
         /// selection.
         /// </summary>
-        public UpdateStudentInfo(string real_student_id ,string stu_id, string stu_nm, string pre_stu_college, string pre_stu_dep, string stu_stype, string ex_no, string brn, string pho, string channel_id, string user_id, string permission ,string gender, string activation_code,string id_card)
+        public UpdateStudentInfo(string real_student_id ,string stu_id, string stu_nm, string pre_stu_college, string pre_stu_dep, string stu_stype, string ex_no, string brn, string pho, string channel_name, string user_id, string permission ,string gender, string activation_code,string id_card)
         {
             InitializeComponent();
 
@@ -77,7 +77,7 @@ namespace OBDAREN
             this.brn = brn;
             this.pho = pho;
             this.real_student_id = real_student_id;
-            this.channel_id = channel_id;
+            this.channel_name = channel_name;
 
             text_fullname.Text = stu_nm;
             text_activation_code.Text = activation_code;
@@ -118,10 +118,9 @@ namespace OBDAREN
                     string branch = ((dynamic)combo_branch.SelectedItem).Text.ToString();
                     string branch_id = ((dynamic)combo_branch.SelectedItem).Value.ToString();
                     string channel = ((dynamic)combo_channel.SelectedItem).Text.ToString();
-                    string channel_iddd = ((dynamic)combo_channel.SelectedItem).Value.ToString();
+                    string channel_id = ((dynamic)combo_channel.SelectedItem).Value.ToString();
                     string gender = ((dynamic)gender_comboBox.SelectedItem).Text.ToString();
                     string activation_code = text_activation_code.Text;
-                    string id_card_ = id_card_text.Text;
 
 
                     ArrayList check_seats = new ArrayList();
@@ -130,7 +129,7 @@ namespace OBDAREN
                     temp_seats.department_id = department_id;
                     temp_seats.study_type = studytypeid;
                     temp_seats.branch_id = branch_id;
-                    temp_seats.channel_id = channel_iddd;
+                    temp_seats.channel_id = channel_id;
                     check_seats.Add(temp_seats);
                     Modeller.FullChecking seats_ = new Modeller.FullChecking();
 
@@ -142,13 +141,11 @@ namespace OBDAREN
                     // the restriction and seat checks below.
                     if ((seats_.checkifactivated(stu_id) == "1")) //if activated
                     {
-                        // These compare display texts, not ids. The channel_id field holds a
-                        // channel name, as the match in the Load handler shows. The college is not
-                        // part of this comparison, so a college change alone still counts as
-                        // unchanged.
-                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_id))
+                        // These compare display texts, not ids. The college is not part of this
+                        // comparison, so a college change alone still counts as unchanged.
+                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_name))
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -166,7 +163,7 @@ namespace OBDAREN
                             // below.
                             if (permission == "4")
                             {
-                                if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                                if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
@@ -189,7 +186,7 @@ namespace OBDAREN
                         // free seats for the new department, study type, branch and channel.
                         if (seats_.is_restricted() == "0")
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -228,7 +225,7 @@ namespace OBDAREN
                                 {
                                     MessageDialog.Show("لا يمكن تعديل معلومات الطالب في الاختيارت الجديدة كونها ممتلئة");
                                 }
-                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender, activation_code, id_card_) > 0)
+                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender, activation_code, id_card) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
@@ -327,8 +324,8 @@ namespace OBDAREN
             for (int i = 0; i < channel_array.Count; i++)
             {
                 combo_channel.Items.Add(new { Text = ((Modeller.branch_modeller)channel_array[i]).channel_name, Value = ((Modeller.branch_modeller)channel_array[i]).id });
-                // channel_id is matched against channel_name, not against the channel id.
-                if (channel_id.Equals((((Modeller.branch_modeller)channel_array[i]).channel_name)))
+                // The channel is matched by its name, not by its id.
+                if (channel_name.Equals((((Modeller.branch_modeller)channel_array[i]).channel_name)))
                 {
                     combo_channel.SelectedIndex = i;
 
@@ -430,9 +427,8 @@ namespace OBDAREN
         private void combo_dep_SelectedIndexChanged(object sender, EventArgs e)
         {
             combo_study_type.Items.Clear();
-            var id = ((dynamic)combo_dep.SelectedItem).Value;
-            string id_temp = id.ToString();
-            if (id_temp == "13" || id_temp == "14")
+            string dep_id = ((dynamic)combo_dep.SelectedItem).Value.ToString();
+            if (dep_id == "13" || dep_id == "14")
             {
                 combo_study_type.Items.Add(new { Text = "صباحي", Value = 1 });
             }
@@ -569,7 +565,7 @@ namespace OBDAREN
                     string branch = ((dynamic)combo_branch.SelectedItem).Text.ToString();
                     string branch_id = ((dynamic)combo_branch.SelectedItem).Value.ToString();
                     string channel = ((dynamic)combo_channel.SelectedItem).Text.ToString();
-                    string channel_iddd = ((dynamic)combo_channel.SelectedItem).Value.ToString();
+                    string channel_id = ((dynamic)combo_channel.SelectedItem).Value.ToString();
                     string gender = ((dynamic)gender_comboBox.SelectedItem).Text.ToString();
                     string activation_code =  text_activation_code.Text;
                     
@@ -578,15 +574,15 @@ namespace OBDAREN
                     temp_seats.department_id = department_id;
                     temp_seats.study_type = studytypeid;
                     temp_seats.branch_id = branch_id;
-                    temp_seats.channel_id = channel_iddd;
+                    temp_seats.channel_id = channel_id;
                     check_seats.Add(temp_seats);
                     Modeller.FullChecking seats_ = new Modeller.FullChecking();
                     int c = 0;
                     if ((seats_.checkifactivated(stu_id) == "1")) //if activated
                     {
-                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_id))
+                        if (pre_stu_dep.Equals(department) && stu_stype.Equals(studytype) && brn.Equals(branch) && channel.Equals(channel_name))
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -615,7 +611,7 @@ namespace OBDAREN
                     {
                         if (seats_.is_restricted() == "0")
                         {
-                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
+                            if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
                             {
                                 Toast.Success("تمت عملية التعديل بنجاح");
                                 changes.Reset();
@@ -650,7 +646,7 @@ namespace OBDAREN
                                 {
                                     MessageDialog.Show("لا يمكن تعديل معلومات الطالب في الاختيارت الجديدة كونها ممتلئة");
                                 }
-                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_iddd, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
+                                else if (student.update_student(fullname, college_id, college, department_id, pre_stu_dep, department, studytypeid, phone, exam_no, branch, stu_id, channel_id, channel, branch_id, user_id, gender,activation_code,id_card) > 0)
                                 {
                                     Toast.Success("تمت عملية التعديل بنجاح");
                                     changes.Reset();
@@ -658,7 +654,6 @@ namespace OBDAREN
                                     text_phone.Text = "";
                                     combo_study_type.Items.Clear();
                                     current_students.Clear();
-                                    Modeller.students_modeller temp = new Modeller.students_modeller();
                                     int new_student_id = Int32.Parse(stu_id);
                                     print_rec(new_student_id);
 
